@@ -14,15 +14,15 @@ Public Class Mtavari
     Private Sub Form1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Me.Icon = My.Resources.FENLEREN
         str_pth1 = Application.StartupPath & "\"
-        If IO.Directory.Exists("C:\inetpub\wwwroot\VelroZo") Then
-            If Not IO.File.Exists("C:\inetpub\wwwroot\VelroZo\myinfo.ini") Then
-                IO.File.Create("C:\inetpub\wwwroot\VelroZo\myinfo.ini").Dispose()
+        If IO.Directory.Exists(My.Settings.VelroZo_dir) Then
+            If Not IO.File.Exists(My.Settings.VelroZo_dir & "\myinfo.ini") Then
+                IO.File.Create(My.Settings.VelroZo_dir & "\myinfo.ini").Dispose()
             End If
         End If
         If System.Diagnostics.Debugger.IsAttached = True Then
             str_pth1 = "D:\DISTRIBUCIA\"
         Else
-            ini = New IniReader.Org.Mentalis.Files.IniReader("C:\inetpub\wwwroot\VelroZo\myinfo.ini")
+            ini = New IniReader.Org.Mentalis.Files.IniReader(My.Settings.VelroZo_dir & "\myinfo.ini")
             ini.Write("path", "users", str_pth1)
         End If
         If IO.File.Exists(str_pth1 & "users.dbf") Then
