@@ -1,7 +1,7 @@
 Module moduli
     'global variables
     'Global dataset  ds 
-    Public Prox_zd As New ge.rs.services.WayBills
+    Public Prox_zd As New RsGe.WayBills
     'master user for reading things
     Public vfp__dz_dir As String = ""
     Public vfp__tmp_dir As String = ""

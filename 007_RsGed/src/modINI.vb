@@ -22,7 +22,7 @@ Module modINI
     ''' </summary>
     Public Sub writeIni(ByVal iniFileName As String, ByVal Section As String, ByVal ParamName As String, ByVal ParamVal As String)
         Dim Result As Integer
-        Result = WritePrivateProfileString(Section, ParamName, ParamVal, iniFileName)
+        Result = New IniReader.Org.Mentalis.Files.IniReader(iniFileName).Write(Section, ParamName, ParamVal)
     End Sub
 
     ''' <summary>
@@ -30,8 +30,8 @@ Module modINI
     ''' </summary>
     Public Function ReadIni(ByVal IniFileName As String, ByVal Section As String, ByVal ParamName As String, ByVal ParamDefault As String) As String
         Dim SpaceCount As Long, Buffer As String, Result As String
-        Buffer = Space$(1024)
-        SpaceCount = GetPrivateProfileString(Section, ParamName, ParamDefault, Buffer, Len(Buffer), IniFileName)
+        Buffer = New IniReader.Org.Mentalis.Files.IniReader(IniFileName).ReadString(Section, ParamName, ParamDefault)
+        SpaceCount = Math.Min(Len(Buffer), 1023)
         ' SpaceCount excludes the terminating null, so this drops the unused space padding.
         Result = Left$(Buffer, SpaceCount)
         ReadIni = Result

@@ -12,6 +12,9 @@ Public Class mtavari
         AddHandler Load, AddressOf mtavari_Load
     End Sub
 
+    Private Sub mtavari_Load(sender As Object, e As EventArgs)
+    End Sub
+
     ''' <summary>
     ''' Returns vL22 plus the hex of the reversed digits after the decimal point. For example, 12.34
     ''' gives vL22 + "2B". It is empty when the number's text has no "." (whole numbers, or a comma

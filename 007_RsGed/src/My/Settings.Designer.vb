@@ -43,6 +43,16 @@ Namespace My
                 Return defaultInstance
             End Get
         End Property
+
+        <Global.System.Configuration.ApplicationScopedSettingAttribute(),  _
+         Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
+         Global.System.Configuration.SpecialSettingAttribute(Global.System.Configuration.SpecialSetting.WebServiceUrl),  _
+         Global.System.Configuration.DefaultSettingValueAttribute("http://127.0.0.1:8081/WayBillService.asmx")>  _
+        Public ReadOnly Property RsGe_d_RsGe_WayBills() As String
+            Get
+                Return CType(Me("RsGe_d_RsGe_WayBills"),String)
+            End Get
+        End Property
     End Class
 End Namespace
 
