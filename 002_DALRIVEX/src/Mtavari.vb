@@ -41,7 +41,7 @@ Public Class Mtavari
             dt_1.Clear()
         Catch ex As Exception
         End Try
-        DataGridView1.DataSource = ""
+        DataGridView1.DataSource = Nothing
         conn1 = New OleDb.OleDbConnection("Provider=VFPOLEDB.1;Data Source=" & str_pth1)
         conn1.Open()
         Try
@@ -481,6 +481,7 @@ Public Class Mtavari
         Finally
             conn1.Close()
         End Try
+        If cr_db1 Then Form1_Load(Me, EventArgs.Empty)
 
     End Sub
 

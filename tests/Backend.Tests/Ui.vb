@@ -14,6 +14,40 @@ Public Module Ui
         Return p
     End Function
 
+    ' A FoxPro free-table folder with every table of stubs/foxpro/schema.sql.
+    Public Function FoxFolder(Optional ByVal folder As String = Nothing) As String
+        If folder Is Nothing Then folder = TempFolder()
+        For Each line As String In File.ReadAllLines(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "schema.sql"))
+            If line.Trim().Length > 0 AndAlso Not line.StartsWith("--") Then Fox(folder, line)
+        Next
+        Return folder
+    End Function
+
+    ' Runs one statement on a FoxPro folder, with ? parameters in order.
+    Public Sub Fox(ByVal folder As String, ByVal sql As String, ParamArray values() As Object)
+        Using conn As New OleDb.OleDbConnection("Provider=VFPOLEDB.1;Data Source=" & folder)
+            conn.Open()
+            Dim cmd As New OleDb.OleDbCommand(sql, conn)
+            For Each v As Object In values
+                cmd.Parameters.AddWithValue("?", v)
+            Next
+            cmd.ExecuteNonQuery()
+        End Using
+    End Sub
+
+    Public Function FoxRows(ByVal folder As String, ByVal sql As String) As DataTable
+        Dim t As New DataTable()
+        Using conn As New OleDb.OleDbConnection("Provider=VFPOLEDB.1;Data Source=" & folder)
+            Call New OleDb.OleDbDataAdapter(sql, conn).Fill(t)
+        End Using
+        Return t
+    End Function
+
+    ' Calls a form's private handler, as the control's event would.
+    Public Function CallPrivate(ByVal target As Object, ByVal name As String, ParamArray args() As Object) As Object
+        Return target.GetType().GetMethod(name, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Public Or Reflection.BindingFlags.Instance).Invoke(target, args)
+    End Function
+
     Public Sub Pump(Optional ByVal times As Integer = 5)
         For i As Integer = 1 To times
             Application.DoEvents()
@@ -35,7 +69,9 @@ Public Module Ui
     Private Sub closer_Tick(sender As Object, e As EventArgs) Handles closer.Tick
         For Each f As Form In New List(Of Form)(Application.OpenForms.Cast(Of Form)())
             If f.GetType().Name = "MessageBoxForm" Then
-                Messages.Add(String.Join(" ", f.Controls.Cast(Of Control)().Select(Function(c) c.Text)) & " " & f.Text)
+                ' Mono's message box draws its text itself and keeps it in a private field.
+                Dim text As Object = f.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)?.GetValue(f)
+                Messages.Add(CStr(text) & " " & f.Text)
                 f.Close()
             End If
         Next
