@@ -185,7 +185,7 @@ Partial Public Class MyData
                 Catch ex As Exception
                     ' Err_msg receives the code -11 as text, not the exception message.
                     data_out...<Key_zd>.Value = 0 : data_out...<Status>.Value = -11 : data_out...<Err_msg>.Value = data_out...<Status>.Value
-                    MsgBox(ex.Message + vbCrLf + ex.StackTrace)
+                    Trace.WriteLine(ex.Message + vbCrLf + ex.StackTrace)
 #Region "Rollback"
                     ' A failing rollback is swallowed so the reply is still returned.
                     Try : dbTran.Rollback() : Catch : End Try

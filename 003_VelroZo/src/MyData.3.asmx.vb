@@ -110,7 +110,7 @@ Partial Public Class MyData
                         ' Values in {n} slots are formatted into the text, while ? marks are bound
                         ' below. OLE DB binds parameters by position, so the AddWithValue calls
                         ' must follow the order of the ? marks, and their names are ignored.
-                        sql_txt = String.Format("INSER INTO prod_old (key_p,bar_code,name,prise2,key_pj,ert_kd,ert,dgg,akt,prise1) VALUES (?,?,?,{3},{4},{5},?,{7},{8},{9})", _
+                        sql_txt = String.Format("INSERT INTO prod_old (key_p,bar_code,name,prise2,key_pj,ert_kd,ert,dgg,akt,prise1) VALUES (?,?,?,{3},{4},{5},?,{7},{8},{9})", _
                                 Key_pn, Trim(CStr(Mytbl2(0).Item("bar_kod"))), Trim(CStr(Mytbl2(0).Item("name"))), Mytbl2(0).Item("prise2"), Mytbl2(0).Item("Key_pj"), _
                                 Mytbl2(0).Item("ert_kd"), Unit_id1, vat_t1, pr_a1, Mytbl2(0).Item("prise1"))
 
@@ -128,7 +128,7 @@ Partial Public Class MyData
                         ' Second history row: the incoming values. Parameter order: key_p,
                         ' bar_code, name, prise2, key_pj, ert, prise1. dgg is .t. when VAT_TYPE is
                         ' 0, and akt is .t. when Enb1 is 1.
-                        sql_txt = String.Format("INSER INTO prod_old (key_p,bar_code,name,prise2,key_pj,ert_kd,ert,dgg,akt,prise1) VALUES (?,?,?,?,?,{5},?,{7},{8},?)", _
+                        sql_txt = String.Format("INSERT INTO prod_old (key_p,bar_code,name,prise2,key_pj,ert_kd,ert,dgg,akt,prise1) VALUES (?,?,?,?,?,{5},?,{7},{8},?)", _
                                Key_pn, goods("BAR_CODE").InnerText.Trim, goods("W_NAME").InnerText.Trim, _
                                Price2n, Key_pjn, Unit_idn, Unit_idx, IIf(Vat_type = 0, ".t.", ".f."), IIf(Enb1n = 1, ".t.", ".f."), Price1n)
 
@@ -202,7 +202,7 @@ Partial Public Class MyData
 
                         ' Logs the new product to prod_old under the same computed key, inside the
                         ' same transaction.
-                        sql_txt = String.Format("INSER INTO prod_old (key_p,bar_code,name,prise2,key_pj,ert_kd,ert,dgg,akt,prise1) VALUES ({0},?,?,?,?,{5},?,{7},{8},?)", _
+                        sql_txt = String.Format("INSERT INTO prod_old (key_p,bar_code,name,prise2,key_pj,ert_kd,ert,dgg,akt,prise1) VALUES ({0},?,?,?,?,{5},?,{7},{8},?)", _
                                R_in + 1, goods("BAR_CODE").InnerText.Trim, goods("W_NAME").InnerText.Trim, _
                                Price2n, Key_pjn, Unit_idn, Unit_idx, IIf(Vat_type = 0, ".t.", ".f."), IIf(Enb1n = 1, ".t.", ".f."), Price1n)
 
@@ -219,7 +219,6 @@ Partial Public Class MyData
                         ret_val.<ID>.Value = CStr(R_in + 1)
                     End If
 
-                    dcD.ExecuteNonQuery()
                     ' Status is set to 1 before Commit. If Commit throws, the Catch overwrites it
                     ' with -8.
                     ret_val.<Status>.Value = CStr(suliteli1)

@@ -6,7 +6,6 @@ Imports System.Data.OleDb
 Imports System.Math
 Imports System.Xml
 Imports System.Xml.Linq
-Imports System.String
 Imports IniReader
 Imports System.Globalization.CultureInfo
 Imports System.Data

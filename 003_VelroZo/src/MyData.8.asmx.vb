@@ -9,7 +9,6 @@ Imports MySql.Data.MySqlClient
 Imports System.Globalization
 Partial Public Class MyData
     Inherits System.Web.Services.WebService
-    Dim dt_t1, dt1m1 As DataTable : Dim culture1 As CultureInfo
     <WebMethod()> Public Function Get_synotec_mk(ByVal rs_us As String, ByVal rs_ps As String, ID As Integer) As XmlNode
         Dim ns As XNamespace = ""
         ' This is the response root: every path sets its STATUS, and XElement_to_xmlNode1 converts
@@ -58,7 +57,7 @@ Partial Public Class MyData
                     ' nsh1 is 1 when oper mod 10 equals 1 and -1 otherwise, so oper 21 adds a
                     ' line's amounts and oper 12 subtracts them; a line counts when the object is
                     ' either key_gm or key_mk.
-                    str_mel = String.Format("SELECT date,SUM((tanxa_2-fasd*raod)*nsh1) tanxa1,SUM(tanxa*nsh1) tanxa FROM (SELECT a.date,IIF(INLIST(a.oper%10,1),01,-1) nsh1,b.Tanxa_2,b.fasd,tanxa FROM synotec a INNER JOIN qseli b ON a.key_zd=b.key_zd WHERE a.key_gm={0} OR a.key_mk={0}) m1 GROUP BY date ORDER BY date", ID)
+                    str_mel = String.Format("SELECT date,SUM((tanxa_2-fasd*raod)*nsh1) tanxa1,SUM(tanxa*nsh1) tanxa FROM (SELECT a.date,IIF(INLIST(a.oper%10,1),01,-1) nsh1,b.Tanxa_2,b.fasd,b.raod,tanxa FROM synotec a INNER JOIN qseli b ON a.key_zd=b.key_zd WHERE a.key_gm={0} OR a.key_mk={0}) m1 GROUP BY date ORDER BY date", ID)
                     dt_t1 = New DataTable()
                     daD = New OleDbDataAdapter(str_mel, vfp_con) : daD.Fill(dt_t1)
                     Dim v_val As Decimal = 0

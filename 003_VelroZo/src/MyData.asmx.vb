@@ -23,7 +23,6 @@ Partial Public Class MyData
     Dim vfp_mcon, vfp_con As OleDbConnection
     Dim daD As OleDbDataAdapter
     Dim dcD As OleDbCommand
-    Const My_Ps1 As String = "CHANGE_ME"
     Dim sql_txt As String
     Dim us_dir1 As String
 
@@ -53,11 +52,11 @@ Partial Public Class MyData
         rt = rtNode
 
 
-        Dim myHost As String = "192.168.1.222"
-        Dim myPort As Integer = 3333
-        Dim myUser As String = "root"
-        Dim myPass As String = "CHANGE_ME"
-        Dim myDb As String = "db_magazin"
+        Dim myHost As String = ConfigurationManager.AppSettings("MySqlHost")
+        Dim myPort As Integer = CInt(ConfigurationManager.AppSettings("MySqlPort"))
+        Dim myUser As String = ConfigurationManager.AppSettings("MySqlUser")
+        Dim myPass As String = ConfigurationManager.AppSettings("MySqlPassword")
+        Dim myDb As String = ConfigurationManager.AppSettings("MySqlDb")
 
         Dim dt As New DataTable
         Try
@@ -128,7 +127,7 @@ Partial Public Class MyData
     Public Function Save_Inv(ByVal su As String, ByVal sp As String, ByVal inv_id As Integer, ByVal inv_gr As Integer, ByVal inv_nom As String, ByVal key_m As Integer) As String
 
         Dim dir_r = get_dir(su, sp)
-        Dim dm As String
+        Dim dm As String = ""
         Dim dr_arr() As String = dir_r.Split("|")
         If CInt(dr_arr(0)) < 0 Then
             dm = dr_arr(1)
@@ -181,7 +180,6 @@ Partial Public Class MyData
             End Try
 
         End If
-        dm = ""
         Return dm
     End Function
 

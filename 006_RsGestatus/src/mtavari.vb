@@ -19,6 +19,142 @@ Public Class mtavari
         AddHandler Me.Load, AddressOf mtavari_Load
     End Sub
 
+    ''' <summary>
+    ''' Command line code|from|to[|...]: the job code, then the dates of the rows to check. -102 also
+    ''' reads the day shift, the allowed difference and 0 for the summary match. The INI beside the
+    ''' program gives the service user and the data folder.
+    ''' </summary>
+    Private Sub mtavari_Load(ByVal sender As System.Object, ByVal e As System.EventArgs)
+        Application.CurrentCulture = System.Globalization.CultureInfo.CreateSpecificCulture("en-GB")
+        saw_Par1 = Trim(Command())
+        Try
+            If Len(saw_Par1) > 0 Then
+                If Not (IsNumeric(Mid(saw_Par1, 1, 1)) Or Mid(saw_Par1, 1, 1) = "-") Then
+                    saw_Par1 = Mid(saw_Par1, 2, Len(saw_Par1) - 2)
+                End If
+                par_arr1 = saw_Par1.Split("|")
+                Par_1 = CInt(par_arr1(0))
+                dt_st11 = CDate(par_arr1(1))
+                dt_st22 = CDate(par_arr1(2))
+                If par_arr1.Length > 4 Then par22 = Val(par_arr1(4))
+                If par_arr1.Length > 5 Then indm_flg = (par_arr1(5) <> "0")
+            End If
+        Catch ex As Exception
+
+        End Try
+        ini = New Global.IniReader.Org.Mentalis.Files.IniReader(Application.StartupPath & "\main.ini")
+        If ini.ReadInteger("baza", "raod", 0) > 0 Then
+            ini = New Global.IniReader.Org.Mentalis.Files.IniReader(Application.StartupPath & "\" & ini.ReadString("baza", "baza_" & ini.ReadInteger("baza", "cur_baza", 1).ToString, "main") & ".ini")
+        End If
+        RS_su1 = ini.ReadString("Def_Us", "user", "")
+        RS_sp1 = wrapper.DecryptData(Trim(ini.ReadString("Def_Us", "pass", "")))
+        vfp__dz_dir = ini.ReadString("path", "DirSrv", Application.StartupPath & "\data")
+        baz_add_tbl()
+
+        VFP_con = New OleDb.OleDbConnection("Provider=VFPOLEDB.1;Data Source=" & vfp__dz_dir)
+        t_dt1 = New DataTable("dz")
+        t_dt1.Columns.Add("shen", Type.GetType("System.String")).DefaultValue = ""
+        ' The partner is the buyer of a sale (oper 1) or purchase return (6), the seller otherwise.
+        txt_sql = "SELECT a.key_zd,a.rsge,a.stat_rs,a.synotec_nom,a.date,m.key_m,m.key_kl mk_kd,m.name,SUM({0}) {2} " & _
+                  "FROM synotec a INNER JOIN qseli b ON a.key_zd=b.key_zd INNER JOIN momcod m ON m.key_m=IIF(INLIST(a.oper%10,1,6),a.key_mk,a.key_gm) " & _
+                  "WHERE a.date BETWEEN ? AND ? AND {1} GROUP BY a.key_zd,a.rsge,a.stat_rs,a.synotec_nom,a.date,m.key_m,m.key_kl,m.name ORDER BY a.date,a.key_zd"
+        Select Case Par_1
+            Case -205, -251
+                txt_sql = String.Format(txt_sql, "b.tanxa_2", "INLIST(a.oper%10,3,4) AND a.rsge>0 AND a.dadast_rs=0", "tanxit")
+            Case -102
+                txt_sql = String.Format(txt_sql, "b.prise1*b.raod", "INLIST(a.oper%10,3) AND a.rsge=0 AND a.stat_rs>=0", "tanxa")
+            Case -700
+                txt_sql = String.Format(txt_sql, "b.tanxa_2", "INLIST(a.oper%10,1) AND a.rsge=0 AND a.stat_rs>=0", "tanxit")
+            Case -401
+                txt_sql = String.Format(txt_sql, "b.prise1*b.raod", "INLIST(a.oper%10,3) AND a.rsge>0", "tanxit")
+                t_dt1.Columns.Add("err_vl", Type.GetType("System.Int32"))
+            Case -100, -101, -150
+                txt_sql = String.Format(txt_sql, "b.tanxa_2", "INLIST(a.oper%10,1,4)", "tanxit")
+                t_dt1.Columns.Add("err_vl", Type.GetType("System.Int32"))
+                t_dt2 = New DataTable("qs")
+                t_dt2.Columns.Add("err_vl", Type.GetType("System.Int32"))
+            Case -26
+                txt_sql = "SELECT a.date,SUM(b.tanxa_2) tanxa_2 FROM synotec a INNER JOIN qseli b ON a.key_zd=b.key_zd " & _
+                          "WHERE a.date BETWEEN ? AND ? AND INLIST(a.oper%10,1) AND a.stat_rs>=0 GROUP BY a.date ORDER BY a.date"
+                t_dt1.Columns.Add("shen2", Type.GetType("System.String")).DefaultValue = ""
+                t_dt1.Columns.Add("tanxa", Type.GetType("System.Double")).DefaultValue = 0
+            Case -25
+                txt_sql = "SELECT a.key_zd,a.rsge,a.synotec_nom,b.key_chq,b.tanxa FROM synotec a INNER JOIN qseli b ON a.key_zd=b.key_zd WHERE inlist(a.oper,1,4) and a.rsge>0 and a.stat_rs>=0 and a.sc_kd#3 and b.tanxa#0 ORDER BY a.key_zd"
+            Case -720, -721, -722, -723, -724, -725
+                txt_sql = ""
+                For Each c_nm As String In New String() {"key_zd", "key_m", "rsge", "rs_dadast", "stat_rs", "type4"}
+                    t_dt1.Columns.Add(c_nm, Type.GetType("System.Int32"))
+                Next
+                For Each c_nm As String In New String() {"car", "synotec_nom", "key_kl", "name", "st_misam", "misam", "coment"}
+                    t_dt1.Columns.Add(c_nm, Type.GetType("System.String"))
+                Next
+                t_dt1.Columns.Add("date", Type.GetType("System.DateTime"))
+                t_dt1.Columns.Add("tanxit", Type.GetType("System.Decimal"))
+                If Par_1 = -723 Or Par_1 = -725 Then
+                    add_dt_xml(rs_cham("", dt_st11, dt_st22.AddSeconds(86399)), 2)
+                Else
+                    add_dt_xml(Prox_zd.get_waybills(RS_su1, RS_sp1, "", "", "", "", dt_st11, dt_st22.AddSeconds(86399), Nothing, Nothing, "", Nothing, Nothing, Nothing, "", Nothing, Nothing, "", ""), 1)
+                End If
+            Case Else
+                txt_sql = ""
+        End Select
+        If txt_sql.Length > 0 Then
+            daP1 = New OleDb.OleDbDataAdapter(txt_sql, VFP_con)
+            If Par_1 <> -25 Then
+                daP1.SelectCommand.Parameters.AddWithValue("date1", dt_st11)
+                daP1.SelectCommand.Parameters.AddWithValue("date2", dt_st22)
+            End If
+            daP1.Fill(t_dt1)
+        End If
+        gash1_vrt1 = t_dt1.Rows.Count
+        If Par_1 = -26 Then
+            ' One row for every day of the range, also for days without sales.
+            Dim dtst1 As Date = dt_st11
+            Do While dtst1 <= dt_st22
+                If t_dt1.Select("date=#" & dtst1.ToString("yyyy-MM-dd") & "#").Length = 0 Then
+                    Dim dr1 As DataRow = t_dt1.NewRow()
+                    dr1("date") = dtst1
+                    dr1("tanxa_2") = 0
+                    t_dt1.Rows.Add(dr1)
+                End If
+                dtst1 = dtst1.AddDays(1)
+            Loop
+            t_dt1.DefaultView.Sort = "date"
+        End If
+        t_dV1 = t_dt1.DefaultView
+
+        DataGridView1.AutoGenerateColumns = False
+        cl_date.DataPropertyName = "date"
+        Select Case Par_1
+            Case -720, -721, -722, -723, -724, -725
+                cl_date.Visible = True
+                Column1.DataPropertyName = "name"
+                Column2.DataPropertyName = "stat_rs"
+                Column3.DataPropertyName = "synotec_nom"
+                Column4.DataPropertyName = "key_kl"
+                Column5.DataPropertyName = "tanxit"
+                Column11.DataPropertyName = "rsge"
+                Column12.DataPropertyName = "rs_dadast"
+                Column13.DataPropertyName = "key_zd"
+            Case -26
+                Column1.DataPropertyName = "date"
+                Column2.DataPropertyName = "tanxa_2"
+                Column3.DataPropertyName = "tanxa"
+                Column4.DataPropertyName = "shen2"
+                Column4.Visible = True
+            Case Else
+                cl_date.Visible = True
+                Column1.DataPropertyName = "synotec_nom"
+                Column2.DataPropertyName = "name"
+                Column3.DataPropertyName = IIf(Par_1 = -102, "tanxa", "tanxit")
+                Column6.DataPropertyName = "stat_rs"
+                Column8.DataPropertyName = "rsge"
+        End Select
+        DataGridView1.DataSource = t_dV1
+        DataGridView1.ContextMenuStrip = ContextMenuStrip1
+        Timer1.Enabled = True
+    End Sub
+
     Private Sub mtavari_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         If frm_cl1 Then
             If MsgBox("ოპერაცია არ დამთავრებულა. შევწყვიტო?", MsgBoxStyle.YesNo) = MsgBoxResult.No Then

@@ -137,9 +137,9 @@ Public Class frm_Mtavari
             Me.T_msg.Clear()
             For bz1 = 0 To bz_names.GetUpperBound(0)
                 crt_bz = bz_names(bz1)
-                ' Each database can be switched off by its index. It is checked unless the setting
-                ' says otherwise.
-                Dim tst1 As Boolean = My_Get_Setting("", "SqlSrv", "chk_" & bz1, True)
+                ' Each database can be switched off by its number (chk_1..5, as the settings form
+                ' saves it). It is checked unless the setting says otherwise.
+                Dim tst1 As Boolean = My_Get_Setting("", "SqlSrv", "chk_" & bz1 + 1, True)
                 If crt_bz.Trim.Length > 0 AndAlso tst1 Then
                     Try
                         ' The tables are cleared for each database so rows from the previous one

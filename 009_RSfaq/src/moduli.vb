@@ -13,7 +13,7 @@ Module moduli
     ''' on each request.
     ''' </summary>
     Public Proxy As New NtosService
-    Public Prox_zd As New RS_faq.rs_zed.WayBills
+    Public Prox_zd As New RsGe.WayBills
 
     ''' <summary>
     ''' Only ever incremented in this module, so it counts failed rows across many calls. Anything

@@ -1,0 +1,1 @@
+<%@ WebService Language="VB" CodeBehind="MyData.asmx.vb" Class="VelroZo.MyData" %>
