@@ -274,7 +274,6 @@ Module moduli
                         add_mod1 = True
                         While drdr_ac.Read()
                             add_mod1 = False
-                            txt1 = drdr_ac(0)
                         End While
                         drdr_ac.Close()
                         drdr_ac.Dispose()

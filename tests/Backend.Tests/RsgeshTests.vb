@@ -65,4 +65,39 @@ Public Class RsgeshTests
         Assert.Equal("UNIT", node.Name)
         Assert.Equal("kg", node("NAME").InnerText)
     End Sub
+
+    ' The routines below read the WayBills stand-in (stubs/serve) and errors.mdb beside the program.
+    Private Shared Function Cached(ByVal sql As String) As Object
+        Using conn As New OleDb.OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & Path.Combine(Windows.Forms.Application.StartupPath, "errors.mdb"))
+            conn.Open()
+            Return New OleDb.OleDbCommand(sql, conn).ExecuteScalar()
+        End Using
+    End Function
+
+    <Fact>
+    Public Sub Error_texts_are_cached_in_errors_mdb_from_the_service()
+        File.Delete(Path.Combine(Windows.Forms.Application.StartupPath, "errors.mdb"))
+        moduli.RS_su1 = "seller1"
+        moduli.RS_sp1 = "seller1pass"
+        Answering(Sub() moduli.baz_add_tbl())
+        Assert.Empty(Messages)
+        Assert.Equal("ზედნადები ვერ მოიძებნა", Cached("SELECT TEXT1 FROM ERROR_CODES WHERE ID1=-102"))
+        Assert.True(CInt(Cached("SELECT COUNT(*) FROM ERROR_CODES")) > 10)
+        Assert.Equal("ოპერაცია არ შესრულდა", moduli.error_val_search("-1", ""))
+        Assert.Equal("-9999", moduli.error_val_search("-9999", ""))    ' unknown: the code itself
+    End Sub
+
+    <Fact>
+    Public Sub Reference_lists_come_from_the_service_sorted_by_id()
+        moduli.RS_su1 = "seller1"
+        moduli.RS_sp1 = "seller1pass"
+        moduli.tr_ekon1 = False
+        moduli.siebi()
+        Assert.Equal(13, moduli.saq_ert1.GetLength(0))
+        Assert.Equal({"1", "10"}, {moduli.saq_ert1(0, 0), moduli.saq_ert1(1, 0)})  ' compared as text
+        Assert.Equal("ცალი", moduli.saq_ert1(0, 1))
+        Assert.Equal(6, moduli.synotec_tp1.GetLength(0))
+        Assert.Equal("4", moduli.synotec_tp1(3, 0))
+        Assert.Equal(5, moduli.trans_tp1.GetLength(0))
+    End Sub
 End Class
