@@ -548,6 +548,7 @@ Module moduli
             Dim j1 As Integer = 0
             Try
                 Dim gooods1 As New DataTable("GOODS_LIST")
+                dt_tmp_dt1 = gooods1
                 gooods1.Columns.Add("ERROR", (Type.GetType("System.Int32")))
                 gooods1.Columns.Add("ID", (Type.GetType("System.Int32")))
                 gooods1.Columns.Add("W_NAME", (Type.GetType("System.String")))
@@ -993,6 +994,7 @@ Module moduli
             Dim j1 As Integer = 0
             Try
                 Dim gooods1 As New DataTable("GOODS_LIST")
+                dt_tmp_dt1 = gooods1
                 gooods1.Columns.Add("ERROR", (Type.GetType("System.Int32")))
                 gooods1.Columns.Add("ID", (Type.GetType("System.Int32")))
                 gooods1.Columns.Add("W_NAME", (Type.GetType("System.String")))
