@@ -1,6 +1,6 @@
 Imports System.Data.OleDb
 Public Class Mtavari
-    Dim M_pass As New Simple3Des("CHANGE_THIS_KEY")
+    Dim M_pass As New Simple3Des("ENCRYPTION_KEY_PLACEHOLDER")
     Dim conn1 As OleDbConnection
     Dim dcd As OleDbCommand
     Dim dAd As OleDbDataAdapter
@@ -47,6 +47,11 @@ Public Class Mtavari
         Try
             txt1 = String.Format("")
             dAd = New OleDbDataAdapter("SELECT * FROM users", conn1)
+            If dt_1.Columns.Count = 0 Then
+                For Each c_nm As String In New String() {"enb1", "admin_ufl", "red_ufl", "wak_ufl", "stum_ufl"}
+                    dt_1.Columns.Add(c_nm, GetType(Boolean))
+                Next
+            End If
             dAd.Fill(dt_1)
 
         Catch ex As Exception

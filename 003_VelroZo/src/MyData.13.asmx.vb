@@ -76,9 +76,9 @@ Partial Public Class MyData
             dcD.ExecuteNonQuery()
             Dim szx As String
             If sn.Trim.Length = 0 Then
-                szx = "SELECT k.*,m.name FROM (SELECT key_m,SUM(vali) vali FROM (SELECT a.key_m,(b.raod*b.prise1-tanxa)*kt vali FROM (SELECT key_gm key_m,key_zd,01 kt FROM synotec WHERE INLIST(oper%10,3) AND stat_rs>=0 UNION ALL SELECT key_mk key_m,key_zd,01 kt FROM synotec WHERE INLIST(oper%10,6) AND stat_rs>=0) a INNER JOIN qseli b ON a.key_zd=b.key_zd) d GROUP BY key_m ORDER BY key_m) k INNER JOIN momcod m on k.key_m=m.key_m"
+                szx = "SELECT k.*,m.name FROM (SELECT key_m,SUM(vali) vali FROM (SELECT a.key_m,(b.raod*b.prise1-tanxa)*kt vali FROM (SELECT key_gm key_m,key_zd,01 kt FROM synotec WHERE INLIST(oper%10,3) AND stat_rs>=0 UNION ALL SELECT key_mk key_m,key_zd,-1 kt FROM synotec WHERE INLIST(oper%10,6) AND stat_rs>=0) a INNER JOIN qseli b ON a.key_zd=b.key_zd) d GROUP BY key_m ORDER BY key_m) k INNER JOIN momcod m on k.key_m=m.key_m"
             Else
-                szx = "SELECT k.*,m.name FROM (SELECT key_m,SUM(vali) vali FROM (SELECT a.key_m,(b.raod*b.prise1-tanxa)*kt vali FROM (SELECT key_gm key_m,key_zd,01 kt FROM synotec WHERE INLIST(oper%10,3) AND stat_rs>=0 AND key_gm IN (SELECT key_m FROM momcod WHERE ALLTRIM(key_kl)==ALLTRIM(?)) UNION ALL SELECT key_mk key_m,key_zd,01 kt FROM synotec WHERE INLIST(oper%10,6) AND stat_rs>=0 AND key_mk IN (SELECT key_m FROM momcod WHERE ALLTRIM(key_kl)==ALLTRIM(?))) a INNER JOIN qseli b ON a.key_zd=b.key_zd) d GROUP BY key_m ORDER BY key_m) k INNER JOIN momcod m on k.key_m=m.key_m"
+                szx = "SELECT k.*,m.name FROM (SELECT key_m,SUM(vali) vali FROM (SELECT a.key_m,(b.raod*b.prise1-tanxa)*kt vali FROM (SELECT key_gm key_m,key_zd,01 kt FROM synotec WHERE INLIST(oper%10,3) AND stat_rs>=0 AND key_gm IN (SELECT key_m FROM momcod WHERE ALLTRIM(key_kl)==ALLTRIM(?)) UNION ALL SELECT key_mk key_m,key_zd,-1 kt FROM synotec WHERE INLIST(oper%10,6) AND stat_rs>=0 AND key_mk IN (SELECT key_m FROM momcod WHERE ALLTRIM(key_kl)==ALLTRIM(?))) a INNER JOIN qseli b ON a.key_zd=b.key_zd) d GROUP BY key_m ORDER BY key_m) k INNER JOIN momcod m on k.key_m=m.key_m"
             End If
             dt_t1 = New DataTable
             daD = New OleDbDataAdapter(szx, vfp_con)

@@ -52,7 +52,7 @@ Partial Public Class MyData
             </WAYBILL>
 
         XML_File = _
-            <WAYBILL_LIST></WAYBILL_LIST>
+            <WAYBILL_LIST><STATUS></STATUS><ERR_MSG></ERR_MSG></WAYBILL_LIST>
 
         Dim err_status As Boolean = True
         Dim Params() As String = get_dir(su, sp).Split("|")
@@ -195,7 +195,7 @@ Partial Public Class MyData
             </WAYBILL>
 
         XML_File = _
-            <WAYBILL_LIST></WAYBILL_LIST>
+            <WAYBILL_LIST><STATUS></STATUS><ERR_MSG></ERR_MSG></WAYBILL_LIST>
 
         Dim err_status As Boolean = True
         Dim Params() As String = get_dir(su, sp).Split("|")

@@ -9,7 +9,6 @@ Public Class DalrivexTests
 
     Public Sub New()
         File.Delete(Path.Combine(program, "users.dbf"))
-        DALRIVEX.My.MySettings.Default.VelroZo_dir = velroZo
         form = New DALRIVEX.Mtavari()
         Answering(Sub() form.Show())
     End Sub
@@ -48,9 +47,22 @@ Public Class DalrivexTests
     End Sub
 
     <Fact>
-    Public Sub Load_records_the_program_folder_in_VelroZo_myinfo_ini()
+    Public Sub Start_records_the_program_folder_in_myinfo_ini_of_the_VelroZo_folder_its_config_names()
+        Dim copy = TempFolder(), bin = AppDomain.CurrentDomain.BaseDirectory
+        For Each f In Directory.GetFiles(bin, "*.dll").Append(Path.Combine(bin, "DALRIVEX.exe"))
+            File.Copy(f, Path.Combine(copy, Path.GetFileName(f)))
+        Next
+        File.WriteAllText(Path.Combine(copy, "DALRIVEX.exe.config"),
+                          File.ReadAllText(Path.Combine(bin, "DALRIVEX.exe.config")).Replace("C:\inetpub\wwwroot\VelroZo", velroZo))
         Dim ini As New IniReader.Org.Mentalis.Files.IniReader(Path.Combine(velroZo, "myinfo.ini"))
-        Assert.Equal(program & "\", ini.ReadString("path", "users", ""))
+        Using p = Diagnostics.Process.Start(New Diagnostics.ProcessStartInfo("mono", "DALRIVEX.exe") With {.WorkingDirectory = copy, .UseShellExecute = False})
+            Dim waited = Diagnostics.Stopwatch.StartNew()
+            While ini.ReadString("path", "users", "") = "" AndAlso waited.Elapsed.TotalSeconds < 60
+                Threading.Thread.Sleep(200)
+            End While
+            p.Kill()
+        End Using
+        Assert.Equal(copy & "\", ini.ReadString("path", "users", ""))
     End Sub
 
     <Fact>
@@ -71,7 +83,7 @@ Public Class DalrivexTests
         AddUser(ChrW(4304) & ChrW(4305), "gio", "secret")
         Dim row As DataRow = Users().Rows.Cast(Of DataRow)().Single()
         Assert.Equal("gio", row("user"))
-        Assert.Equal("secret", New DALRIVEX.Simple3Des("CHANGE_THIS_KEY").DecryptData(row("pass")))
+        Assert.Equal("secret", New DALRIVEX.Simple3Des("ENCRYPTION_KEY_PLACEHOLDER").DecryptData(row("pass")))
         Assert.Equal(ChrW(1040) & ChrW(1041), row("sn"))            ' stored in the old font's codes
         Assert.Equal(1, row("enb1"))
         Assert.Equal(ChrW(4304) & ChrW(4305), form.DataGridView1.Rows(0).Cells("sn").Value)
@@ -100,6 +112,8 @@ Public Class DalrivexTests
         CreateTable()
         AddUser("a", "gio", "secret")
         AddUser("b", "nino", "pw")
+        Assert.Equal(True, form.DataGridView1.Rows(1).Cells("enb1").FormattedValue)
+        Assert.Equal(False, form.DataGridView1.Rows(1).Cells("admin_ufl").FormattedValue)
         Pick(1)
         Assert.Equal("nino", form.T_user.Text)
         Assert.True(form.Ch_enb1.Checked)
@@ -109,12 +123,13 @@ Public Class DalrivexTests
         Answering(Sub() form.bt_save.PerformClick())
         Dim nino As DataRow = Users().Rows(1)
         Assert.Equal(0, nino("enb1"))
+        Assert.Equal(False, form.DataGridView1.Rows(1).Cells("enb1").FormattedValue)
         Assert.Equal("E:\other\", nino("baza"))
-        Assert.Equal("pw", New DALRIVEX.Simple3Des("CHANGE_THIS_KEY").DecryptData(nino("pass")))
+        Assert.Equal("pw", New DALRIVEX.Simple3Des("ENCRYPTION_KEY_PLACEHOLDER").DecryptData(nino("pass")))
         Pick(1)
         form.T_pass.Text = "new"
         Answering(Sub() form.bt_save.PerformClick())
-        Assert.Equal("new", New DALRIVEX.Simple3Des("CHANGE_THIS_KEY").DecryptData(Users().Rows(1)("pass")))
+        Assert.Equal("new", New DALRIVEX.Simple3Des("ENCRYPTION_KEY_PLACEHOLDER").DecryptData(Users().Rows(1)("pass")))
         Assert.Equal(1, Users().Rows(0)("enb1"))
     End Sub
 

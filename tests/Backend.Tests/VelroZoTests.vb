@@ -139,6 +139,26 @@ Public Class VelroZoTests
     End Sub
 
     <Fact>
+    Public Sub A_user_saved_through_DALRIVEX_passes_Check()
+        Dim program = Windows.Forms.Application.StartupPath
+        File.Delete(Path.Combine(program, "users.dbf"))
+        Try
+            Using form As New DALRIVEX.Mtavari()
+                Answering(Sub() form.Show())
+                Answering(Sub() form.Button3.PerformClick())
+                form.bt_new.PerformClick()
+                form.T_user.Text = "gio" : form.T_pass.Text = "pw" : form.T_ini_fl.Text = Path.Combine(root, "anna.ini") : form.T_baza.Text = data
+                form.Ch_enb1.Checked = True : form.Ch_admin_ufl.Checked = True
+                Answering(Sub() form.bt_save.PerformClick())
+            End Using
+            File.WriteAllText(myinfo, $"[path]{vbCrLf}users={program}/{vbCrLf}")
+            Assert.Equal("1|0|0|0|", Soap("Check", "su", "gio", "sp", "pw").Value)
+        Finally
+            File.Delete(Path.Combine(program, "users.dbf"))
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub Get_Params_returns_the_user_columns_without_key_and_credentials()
         Dim o = Soap("Get_Params", "su", "anna", "sp", "secret").<Objects>.<Object>.Single()
         Assert.Equal("1", o.<admin_ufl>.Value) : Assert.Equal("abc", o.<flg_ufl>.Value)
@@ -313,6 +333,7 @@ Public Class VelroZoTests
     <Fact>
     Public Sub get_waybills_lists_the_days_waybills()
         Dim w = Soap("get_waybills", "su", "anna", "sp", "secret", "buyer_tin", "", "begin_date_s", Date.Today.ToString("yyyy-MM-dd") & "T00:00:00").<WAYBILL>.Single()
+        Assert.Equal("-4", Soap("get_waybills", "su", "anna", "sp", "wrong", "buyer_tin", "").<STATUS>.Value)
         Assert.Equal({"10", "Tbilisi. Rustaveli 5", "Store", "200123", "6", "2", "AA-001-AA", "ZD-10"},
                      {w.<ID>.Value, w.<END_ADDRESS>.Value, w.<SELLER_NAME>.Value, w.<BUYER_TIN>.Value, w.<FULL_AMOUNT>.Value, w.<PAY>.Value, w.<CAR_NUMBER>.Value, w.<WAYBILL_NUMBER>.Value})
     End Sub
@@ -320,7 +341,8 @@ Public Class VelroZoTests
     <Fact>
     Public Sub get_waybills2_filters_by_seller_and_status()
         Dim r = Soap("get_waybills2", "su", "anna", "sp", "secret", "key_rl", 1, "zd_stat", "0", "dm_pir", "", "buyer_tin", "")
-        Assert.Equal("10", r.<WAYBILL>.Single().<ID>.Value)
+        Assert.Equal({"10", "10"}, {r.<WAYBILL>.Single().<ID>.Value, r.<STATUS>.Value})
+        Assert.Equal("-4", Soap("get_waybills2", "su", "anna", "sp", "wrong", "key_rl", 1, "zd_stat", "0", "dm_pir", "", "buyer_tin", "").<STATUS>.Value)
         Assert.Empty(Soap("get_waybills2", "su", "anna", "sp", "secret", "key_rl", 4, "zd_stat", "0", "dm_pir", "", "buyer_tin", "").<WAYBILL>)
     End Sub
 
@@ -392,9 +414,11 @@ Public Class VelroZoTests
     End Sub
 
     <Fact>
-    Public Sub Get_Debt_gives_the_debts_by_client()
+    Public Sub Get_Debt_gives_the_debts_by_client_less_returns()
+        Run(data, "INSERT INTO synotec (key_zd,date,oper,key_gm,key_mk,rsge,stat_rs) VALUES (13,{^2024-01-06},6,1,2,0,0)",
+                  "INSERT INTO qseli (key_chq,key_zd,key_p,prise1,prise2,raod,tanxa_2,tanxa,fasd,rsge) VALUES (103,13,1,1,1,2,2,0,0,0)")
         Dim r = Soap("Get_Debt", "rs_us", "anna", "rs_ps", "secret", "sn", "")
-        Assert.Equal({"7", "0.01"}, r...<Debt>.Select(Function(x) x.Value).ToArray())
+        Assert.Equal({"5", "0.01"}, r...<Debt>.Select(Function(x) x.Value).ToArray())
         Assert.Equal("4", Soap("Get_Debt", "rs_us", "anna", "rs_ps", "secret", "sn", "400")...<ID>.Single().Value)
     End Sub
 

@@ -44,16 +44,13 @@ Namespace My
             End Get
         End Property
 
-        <Global.System.Configuration.UserScopedSettingAttribute(), _
+        <Global.System.Configuration.ApplicationScopedSettingAttribute(), _
          Global.System.Diagnostics.DebuggerNonUserCodeAttribute(), _
          Global.System.Configuration.DefaultSettingValueAttribute("C:\inetpub\wwwroot\VelroZo")> _
-        Public Property VelroZo_dir() As String
+        Public ReadOnly Property VelroZo_dir() As String
             Get
                 Return CType(Me("VelroZo_dir"), String)
             End Get
-            Set(ByVal value As String)
-                Me("VelroZo_dir") = value
-            End Set
         End Property
     End Class
 End Namespace
