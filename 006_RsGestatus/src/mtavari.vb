@@ -273,6 +273,9 @@ Public Class mtavari
                 End Try
                 GoTo End4
 
+            Case -725
+                GoTo End4
+
             Case -26
                 Dim r As Xml.XmlNode = Nothing
                 Dim royel1 As DataRow()
@@ -495,8 +498,8 @@ Public Class mtavari
                             tanx_ay = 0
                             For Each xm3 As XmlNode In xm2.ChildNodes
                                 If CInt(xm3("STATUS").InnerText) > 0 AndAlso xm3("SELLER_TIN").InnerText.Trim = Trim(row1("mk_kd")) Then
-                                    tanx_ay = Math.Abs(IIf(CDbl(xm3("TYPE").InnerText) = 5, -1, 1) * CDbl(xm3("FULL_AMOUNT").InnerText) - row1("tanxa"))
-                                    If tanx_ay <= par22 Then
+                                    tanx_ay = IIf(CDbl(xm3("TYPE").InnerText) = 5, -1, 1) * CDbl(xm3("FULL_AMOUNT").InnerText) - row1("tanxa")
+                                    If Math.Abs(tanx_ay) <= par22 Then
                                         daP1 = _
                                             New OleDb.OleDbDataAdapter("Select key_zd FROM synotec WHERE rsge= ?", VFP_con)
                                         daP1.SelectCommand.Parameters.AddWithValue("rsge", CInt(xm3("ID").InnerText))

@@ -6,7 +6,7 @@ Public Class User1
 
         ' Convert.ToBoolean accepts only "True" or "False" in any case and throws on any other
         ' stored text. A missing key falls back to "true".
-        chk_tr1.Checked = Convert.ToBoolean(modINI.ReadIni(moduli.fl_nm_ini, "MGS_R_RS", "tr_ekonom", "true"))
+        chk_tr1.Checked = Convert.ToBoolean(modINI.ReadIni(moduli.fl_nm_ini, "FENLEREN_R_RS", "tr_ekonom", "true"))
     End Sub
 
     Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button2.Click
@@ -20,7 +20,7 @@ Public Class User1
         modINI.writeIni(moduli.fl_nm_ini, "Def_Us", "un_id", Trim(TextBox2.Text))
 
         ' Boolean.ToString writes "True" or "False", which the load step reads back.
-        modINI.writeIni(moduli.fl_nm_ini, "MGS_R_RS", "tr_ekonom", chk_tr1.Checked.ToString)
+        modINI.writeIni(moduli.fl_nm_ini, "FENLEREN_R_RS", "tr_ekonom", chk_tr1.Checked.ToString)
         Me.Close()
     End Sub
 

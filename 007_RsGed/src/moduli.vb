@@ -80,7 +80,7 @@ Module moduli
             flg_rs = Prox_zd.close_waybill(RS_su1, RS_sp1, RS_dz_zd_ID1)
 
             If flg_rs = 1 Then
-                txt_con_st1 = "update synotec set stat_rs=2 WHERE rsge=" & RS_dz_zd_ID1
+                txt_con_st1 = "update " & IIf(CInt(cr_roW1("zd_tp1")) = 4, "gzis", "synotec") & " set stat_rs=2 WHERE rsge=" & RS_dz_zd_ID1
                 Dim zeddcm2a As New OleDb.OleDbCommand(txt_con_st1, VFP_con)
                 zeddcm2a.ExecuteNonQuery()
                 cr_roW1("shen2") = "დასრულდა"
@@ -125,7 +125,7 @@ Module moduli
             End If
 
             If flg_rs = 1 Then
-                txt_con_st1 = "update synotec set stat_rs=-2 where rsge=" & RS_dz_zd_ID1
+                txt_con_st1 = "update " & IIf(CInt(cr_roW1("zd_tp1")) = 4, "gzis", "synotec") & " set stat_rs=-2 where rsge=" & RS_dz_zd_ID1
                 Dim zeddcm2a As New OleDb.OleDbCommand(txt_con_st1, VFP_con)
                 zeddcm2a.ExecuteNonQuery()
                 cr_roW1("shen2") = st1

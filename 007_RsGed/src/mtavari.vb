@@ -76,8 +76,8 @@ Public Class mtavari
         Dim dr1 As DataRow = zd_dt1.Rows(0)
         ID1.Text = dr1("rsge")
         waybill_number1.Text = Trim(dr1("synotec_nom") & "")
-        mkidv.Text = Trim(dr1("mk_kd") & "") & " - " & Trim(dr1("name") & "")
-        misam.Text = Trim(dr1("misam") & "")
+        mkidv.Text = Trim(dr1("mk_kd") & "") & " - " & conv_geoTimes(Trim(dr1("name") & ""))
+        misam.Text = conv_geoTimes(Trim(dr1("misam") & ""))
         If dt_tmp_dt1 IsNot Nothing Then
             DataGridView1.DataSource = dt_tmp_dt1
             TextBox1.Text = dt_tmp_dt1.Compute("SUM(AMOUNT)", "").ToString

@@ -37,6 +37,11 @@ Public Class WayBillService
         Return Node(<RESULT><STATUS><%= code %></STATUS></RESULT>)
     End Function
 
+    ' save_waybill's refusal: its caller reads GOODS_LIST in every answer.
+    Private Shared Function Refused(code As Integer) As XmlNode
+        Return Node(<RESULT><STATUS><%= code %></STATUS><GOODS_LIST/></RESULT>)
+    End Function
+
     Private Shared Function RefNode(list As String, root As String, item As String) As XmlNode
         Return Node(New XElement(root, RefList(list).Select(Function(e) New XElement(item, New XElement("ID", e.@id), New XElement("NAME", e.@name)))))
     End Function
@@ -92,8 +97,8 @@ Public Class WayBillService
     <WebMethod()>
     Public Function save_waybill(su As String, sp As String, waybill As XmlNode) As XmlNode
         Dim u = FindUser(su, sp)
-        If u Is Nothing Then Return Result(-100)
-        If waybill Is Nothing Then Return Result(-1)
+        If u Is Nothing Then Return Refused(-100)
+        If waybill Is Nothing Then Return Refused(-1)
         Dim w = XElement.Parse(waybill.OuterXml)
         For Each e In w.DescendantsAndSelf() : e.Name = e.Name.LocalName : Next
         If w.Name <> "WAYBILL" AndAlso w.Element("WAYBILL") IsNot Nothing Then w = w.Element("WAYBILL")
@@ -103,9 +108,9 @@ Public Class WayBillService
             Dim old As Dictionary(Of String, Object) = Nothing
             If id > 0 Then
                 old = Row("SELECT * FROM waybill WHERE ID=?", id)
-                If old Is Nothing Then Return Result(-102)
-                If CInt(old("SELER_UN_ID")) <> u.UnId Then Return Result(-101)
-                If CInt(old("STATUS")) <> 0 AndAlso CInt(old("STATUS")) <> 1 Then Return Result(-103)
+                If old Is Nothing Then Return Refused(-102)
+                If CInt(old("SELER_UN_ID")) <> u.UnId Then Return Refused(-101)
+                If CInt(old("STATUS")) <> 0 AndAlso CInt(old("STATUS")) <> 1 Then Return Refused(-103)
             End If
             Dim v As New Dictionary(Of String, Object)
             For Each n In Sent
@@ -113,7 +118,7 @@ Public Class WayBillService
             Next
             v("CAR_NUMBER") = If(CStr(v("CAR_NUMBER")), "").Replace(" ", "").Replace("-", "").ToUpperInvariant
             Dim type = If(IntOf(f("TYPE")), 0)
-            If Not RefList("waybill_types").Any(Function(e) CInt(e.@id) = type) Then Return Result(-1001)
+            If Not RefList("waybill_types").Any(Function(e) CInt(e.@id) = type) Then Return Refused(-1001)
             v("TYPE") = type
             Dim status = If(If(IntOf(f("STATUS")), 0) = 1 OrElse (old IsNot Nothing AndAlso CInt(old("STATUS")) = 1), 1, 0)
             v("STATUS") = status
@@ -124,23 +129,23 @@ Public Class WayBillService
             If {2, 3, 5, 6}.Contains(type) Then
                 Dim chek = If(IntOf(f("CHEK_BUYER_TIN")), 1)
                 v("BUYER_TIN") = f("BUYER_TIN") : v("CHEK_BUYER_TIN") = chek
-                If f("BUYER_TIN") = "" Then Return Result(-1002)
+                If f("BUYER_TIN") = "" Then Return Refused(-1002)
                 If chek <> 0 Then
                     Dim b = TaxpayerByTin(f("BUYER_TIN"))
-                    If b Is Nothing Then Return Result(-1002)
+                    If b Is Nothing Then Return Refused(-1002)
                     v("BUYER_UN_ID") = b.UnId : v("BUYER_NAME") = b.Name
                 Else
-                    If f("BUYER_NAME") = "" Then Return Result(-1003)
+                    If f("BUYER_NAME") = "" Then Return Refused(-1003)
                     v("BUYER_NAME") = f("BUYER_NAME")
                 End If
             End If
             If {1, 2, 4, 5}.Contains(type) Then
                 Dim tr = If(IntOf(f("TRANS_ID")), 0)
-                If Not RefList("trans_types").Any(Function(e) CInt(e.@id) = tr) Then Return Result(-1006)
-                If (tr = 1 OrElse tr = 6) AndAlso (v("CAR_NUMBER") = "" OrElse f("DRIVER_TIN") = "") Then Return Result(-1006)
+                If Not RefList("trans_types").Any(Function(e) CInt(e.@id) = tr) Then Return Refused(-1006)
+                If (tr = 1 OrElse tr = 6) AndAlso (v("CAR_NUMBER") = "" OrElse f("DRIVER_TIN") = "") Then Return Refused(-1006)
             End If
-            If f("BEGIN_DATE") <> "" AndAlso ParseD(f("BEGIN_DATE")) Is Nothing Then Return Result(-1007)
-            If f("DELIVERY_DATE") <> "" AndAlso ParseD(f("DELIVERY_DATE")) Is Nothing Then Return Result(-1007)
+            If f("BEGIN_DATE") <> "" AndAlso ParseD(f("BEGIN_DATE")) Is Nothing Then Return Refused(-1007)
+            If f("DELIVERY_DATE") <> "" AndAlso ParseD(f("DELIVERY_DATE")) Is Nothing Then Return Refused(-1007)
             v("BEGIN_DATE") = If(ParseD(f("BEGIN_DATE")), If(old IsNot Nothing AndAlso old("BEGIN_DATE") IsNot Nothing, old("BEGIN_DATE"), D(Date.Now)))
             v("DELIVERY_DATE") = ParseD(f("DELIVERY_DATE"))
 

@@ -12,7 +12,8 @@ Public Class RsGedTests
     Public Sub New()
         For Each sql As String In {
             "INSERT INTO momcod (key_m, key_kl, name, misam, city, key_rg, ucxo, shen) VALUES (1, '204000001', 'Sawyobi', 'Rustaveli 1', 'Tbilisi', 1, .F., '')",
-            "INSERT INTO momcod (key_m, key_kl, name, misam, city, key_rg, ucxo, shen) VALUES (2, '204000002', 'Maghazia', 'Tsereteli 5', 'Kutaisi', 1, .F., 'call before')",
+            "INSERT INTO momcod (key_m, key_kl, name, misam, city, key_rg, ucxo, shen) VALUES (2, '204000002', 'Maghazia " & ChrW(1040) & "', 'Tsereteli 5" & ChrW(1041) & "', 'Kutaisi', 1, .F., 'call before')",
+            "INSERT INTO momcod (key_m, key_kl, name, misam, city, key_rg, ucxo, shen) VALUES (4, '204999999', 'Unknown', 'Poti', 'Poti', 1, .F., '')",
             "INSERT INTO momcod (key_m, key_kl, name, misam, city, key_rg, ucxo, shen) VALUES (3, '12345678910', 'Refused', 'Gori', 'Gori', 1, .F., '')",
             "INSERT INTO region (key_rg, name) VALUES (1, 'Imereti')",
             "INSERT INTO klients (key_kl, name, fasd, dgg_tav, spc_kod) VALUES ('204000002', 'Maghazia', 0, .F., .F.)",
@@ -26,7 +27,7 @@ Public Class RsGedTests
         Next
         ' key_zd, buyer, driver, type, status to send (1 active, 0 saved)
         For Each w As Integer() In {New Integer() {100, 2, 1, 2, 1}, New Integer() {101, 2, 1, 2, 0}, New Integer() {102, 2, 9, 2, 1},
-                                    New Integer() {103, 2, 1, 0, 1}, New Integer() {104, 3, 1, 2, 1}}
+                                    New Integer() {103, 2, 1, 0, 1}, New Integer() {104, 3, 1, 2, 1}, New Integer() {105, 4, 1, 2, 1}}
             Fox(data, "INSERT INTO synotec (key_zd, date, oper, key_gm, key_mk, key_mn, key_md, key_dg, synotec_nom, rsge, stat_rs, key_gz, zd_tp1) VALUES (?, DATE(2024,5,10), 1, 1, ?, 1, ?, 0, '', 0, ?, 0, ?)", w(0), w(1), w(2), w(4), w(3))
             Fox(data, "INSERT INTO qseli (key_chq, key_zd, key_p, prise1, prise2, raod, tanxa_2, rsge) VALUES (1, ?, 10, 1, 1.5, 4, 6, 0)", w(0))
             Fox(data, "INSERT INTO qseli (key_chq, key_zd, key_p, prise1, prise2, raod, tanxa_2, rsge) VALUES (2, ?, 11, 2, 2.5, 2, 5, 0)", w(0))
@@ -78,8 +79,8 @@ Public Class RsGedTests
         Assert.NotEqual("0", f.ID1.Text)
         Assert.Equal(Trim(Row(100)("synotec_nom")), f.waybill_number1.Text)
         Assert.StartsWith("10", f.waybill_number1.Text)
-        Assert.Equal("204000002 - Maghazia", f.mkidv.Text)
-        Assert.Equal("Tsereteli 5", f.misam.Text)
+        Assert.Equal("204000002 - Maghazia " & ChrW(4304), f.mkidv.Text)
+        Assert.Equal("Tsereteli 5" & ChrW(4305), f.misam.Text)
         Assert.Equal("11", f.TextBox1.Text)
         Assert.Equal(2, f.DataGridView1.Rows.Count)
         Assert.Equal("Puri", f.DataGridView1.Rows(0).Cells("W_NAME").Value)
@@ -107,6 +108,8 @@ Public Class RsGedTests
         Assert.Equal(Trim(g("synotec_nom")), f.waybill_number1.Text)
         Assert.Equal("25", f.TextBox1.Text)
         Assert.Equal(1, f.DataGridView1.Rows.Count)
+        Assert.Equal("დასრულდა", Run(13, 200).Label3.Text)
+        Assert.Equal(2, FoxRows(data, "SELECT * FROM gzis WHERE key_gz=200").Rows(0)("stat_rs"))
         f.Dispose()
     End Sub
 
@@ -177,6 +180,7 @@ Public Class RsGedTests
         Assert.Equal("ჩანაწერი ვერ მოინახა", Run(1, 102).Label3.Text)
         Assert.Equal("მიუთითეთ ზედნადების ტიპი", Run(1, 103).Label3.Text)
         Assert.Equal("სააიდენტიფიკაციო კოდი -12345678910 არასწორია", Run(1, 104).Label3.Text)
+        Assert.Contains("მყიდველის საიდენტიფიკაციო კოდი არასწორი", Run(1, 105).Label3.Text)
         Assert.Equal(0, FoxRows(data, "SELECT * FROM synotec WHERE rsge<>0").Rows.Count)
     End Sub
 End Class

@@ -67,7 +67,7 @@ Public Class RsGestatusTests
 
     ' Starts the form as the command line code|from|to would (user's INI beside the program) and
     ' waits until the job has run (OK enabled).
-    Private Function Run(code As Integer, user As String, Optional days As Integer = 1, Optional wait As Boolean = True) As mtavari
+    Private Function Run(code As Integer, user As String, Optional days As Integer = 1, Optional wait As Boolean = True, Optional allowed As Double = 0) As mtavari
         File.WriteAllText(Path.Combine(Application.StartupPath, "main.ini"),
             "[Def_Us]" & vbLf & "user=" & user & vbLf & "pass=" & moduli.wrapper.EncryptData(user & "pass") & vbLf &
             "[path]" & vbLf & "DirSrv=" & data & vbLf)
@@ -75,6 +75,7 @@ Public Class RsGestatusTests
         Dim f As New mtavari()
         SetField(f, "dt_st11", day)
         SetField(f, "dt_st22", day.AddDays(days - 1))
+        SetField(f, "par22", allowed)
         Answering(Sub()
                       f.Show()
                       Dim until = Date.Now.AddSeconds(60)
@@ -137,6 +138,15 @@ Public Class RsGestatusTests
     End Sub
 
     <Fact>
+    Public Sub Incoming_list_725_stays_open()
+        Dim w1 = RsWaybill(30D)
+        Using f = Run(-725, "buyer1")
+            Assert.True(f.Visible)
+            Assert.Equal(w1, CInt(f.DataGridView1.Rows.Cast(Of DataGridViewRow)().Single().Cells("Column11").Value))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub Cancel_menu_cancels_the_waybill_at_the_service()
         Dim w1 = RsWaybill(100D)
         Using f = Run(-722, "seller1")
@@ -185,6 +195,18 @@ Public Class RsGestatusTests
         Assert.Equal(1, CInt(Sql("SELECT stat_rs FROM synotec WHERE key_zd=1")))
         Assert.Equal(0, CInt(Sql("SELECT rsge FROM synotec WHERE key_zd=2")))
         Assert.Equal("1", Rs(w1, "IS_CONFIRMED"))
+    End Sub
+
+    <Fact>
+    Public Sub Match_102_books_the_allowed_difference_with_its_sign()
+        Dim w1 = RsWaybill(59.5D), w2 = RsWaybill(70.5D)
+        Waybill(1, 3, 0, "", 60D)
+        Waybill(2, 3, 0, "", 70D)
+        Using f = Run(-102, "buyer1", allowed:=1)
+            Assert.Equal({CStr(w1), CStr(w2)}, {Shen(f, 0), Shen(f, 1)})
+        End Using
+        Assert.Equal(59.5D, CDec(Sql("SELECT SUM(tanxa_2) FROM qseli WHERE key_zd=1")))
+        Assert.Equal(70.5D, CDec(Sql("SELECT SUM(tanxa_2) FROM qseli WHERE key_zd=2")))
     End Sub
 
     <Fact>
