@@ -62,7 +62,12 @@ Public Class RsGedTests
         For Each f As Form In New List(Of Form)(Application.OpenForms.Cast(Of Form)())
             If f.Name = "LoginForm1" OrElse f.Name = "User1" Then
                 seen.Add(f.Name & ":" & f.Controls.Find("UsernameTextBox", True)(0).Text)
-                f.Close()
+                If f.Name = "User1" Then
+                    CType(f.Controls.Find("chk_tr1", True)(0), CheckBox).Checked = False
+                    CType(f.Controls.Find("Button3", True)(0), Button).PerformClick()      ' save
+                Else
+                    f.Close()
+                End If
             End If
         Next
     End Sub
@@ -142,9 +147,11 @@ Public Class RsGedTests
     End Sub
 
     <Fact>
-    Public Sub Settings_open_User1_with_the_service_user()
+    Public Sub Settings_open_User1_with_the_service_user_and_save_traffic_economy_for_the_next_start()
         Run(6).Dispose()
         Assert.Contains("User1:seller1", seen)
+        Run(0).Dispose()
+        Assert.False(RsGe_d.moduli.tr_ekon1)
     End Sub
 
     <Fact>
