@@ -1,4 +1,3 @@
-Imports System.Data.OleDb
 Imports System.Reflection
 Imports System.Windows.Forms
 Imports RS_faq
@@ -14,11 +13,7 @@ Public Class RSfaqTests
 
     Public Sub New()
         Directory.CreateDirectory(data)
-        Dim root As String = AppContext.BaseDirectory
-        Do Until File.Exists(Path.Combine(root, "stubs/foxpro/schema.sql"))
-            root = Path.GetDirectoryName(root.TrimEnd("/"c))
-        Loop
-        For Each line As String In File.ReadAllLines(Path.Combine(root, "stubs/foxpro/schema.sql"))
+        For Each line As String In File.ReadAllLines(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "schema.sql"))
             If System.Text.RegularExpressions.Regex.IsMatch(line, "^CREATE TABLE (faqt|synotec|qseli|produqti|erteuli|klients) ") Then Sql(line)
         Next
         Sql("INSERT INTO produqti (key_p,name,ert_kd,ert,dgg,ak_ktg) VALUES (10,'Water',1,'',.T.,.F.)")
@@ -31,15 +26,7 @@ Public Class RSfaqTests
     End Sub
 
     Private Function Sql(text As String, ParamArray values() As Object) As Object
-        Using con As New OleDbConnection("Provider=VFPOLEDB.1;Data Source=" & data)
-            con.Open()
-            Dim cmd As New OleDbCommand(text, con)
-            For Each v In values
-                cmd.Parameters.AddWithValue("?", v)
-            Next
-            If text.StartsWith("SELECT") Then Return cmd.ExecuteScalar()
-            Return cmd.ExecuteNonQuery()
-        End Using
+        Return Fox(data, text, values)
     End Function
 
     ' Invoice key_f of May 2024 for the buyer, with two waybills: 2 Water for 118 and 1 Bread for 50.

@@ -1,4 +1,3 @@
-Imports System.Data.OleDb
 Imports System.Diagnostics
 Imports System.Reflection
 Imports System.Windows.Forms
@@ -23,15 +22,7 @@ Public Class RsGestatusTests
     End Sub
 
     Private Function Sql(text As String, ParamArray values() As Object) As Object
-        Using con As New OleDbConnection("Provider=VFPOLEDB.1;Data Source=" & data)
-            con.Open()
-            Dim cmd As New OleDbCommand(text, con)
-            For Each v In values
-                cmd.Parameters.AddWithValue("?", v)
-            Next
-            If text.StartsWith("SELECT") Then Return cmd.ExecuteScalar()
-            Return cmd.ExecuteNonQuery()
-        End Using
+        Return Fox(data, text, values)
     End Function
 
     ' A day of its own for each test: the stand-in service keeps the waybills of every run.

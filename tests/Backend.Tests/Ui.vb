@@ -23,17 +23,18 @@ Public Module Ui
         Return folder
     End Function
 
-    ' Runs one statement on a FoxPro folder, with ? parameters in order.
-    Public Sub Fox(ByVal folder As String, ByVal sql As String, ParamArray values() As Object)
+    ' Runs one statement on a FoxPro folder, with ? parameters in order; a SELECT gives its first value.
+    Public Function Fox(ByVal folder As String, ByVal sql As String, ParamArray values() As Object) As Object
         Using conn As New OleDb.OleDbConnection("Provider=VFPOLEDB.1;Data Source=" & folder)
             conn.Open()
             Dim cmd As New OleDb.OleDbCommand(sql, conn)
             For Each v As Object In values
                 cmd.Parameters.AddWithValue("?", v)
             Next
-            cmd.ExecuteNonQuery()
+            If sql.StartsWith("SELECT") Then Return cmd.ExecuteScalar()
+            Return cmd.ExecuteNonQuery()
         End Using
-    End Sub
+    End Function
 
     Public Function FoxRows(ByVal folder As String, ByVal sql As String) As DataTable
         Dim t As New DataTable()
