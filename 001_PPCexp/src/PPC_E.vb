@@ -104,7 +104,7 @@ Public Class PPC_E
                                 fl_nm1 = dyn_fl.Item(0).FileName
                                 L_ppk.Text &= " (" & fl_nm1 & ")"
                                 R_pock.Checked = True
-                                tmp_fl_nm1 = "d:\Distribucia\tmp.sdf"
+                                tmp_fl_nm1 = System.IO.Path.Combine(System.IO.Path.GetTempPath(), "tmp.sdf")
                                 rp1.CopyFileFromDevice(tmp_fl_nm1, s1, True)
                                 con_str1 = "Data Source=" & tmp_fl_nm1 & "; Encrypt Database=True;File Mode=Exclusive;Persist Security Info=False;"
                             End If
@@ -210,6 +210,7 @@ Public Class PPC_E
             If good1 Then
 
             End If
+            ds_ppc = New DataSet
             conn = New SqlCeConnection(con_str1)
             conn.Open()
             Try
@@ -285,7 +286,8 @@ Public Class PPC_E
 
             Catch ex2 As Exception
                 MsgBox(ex2.Message & "" & vbNewLine & ex2.StackTrace)
-
+                bt_shop.Enabled = False
+                Exit Sub
             Finally
                 conn.Close()
             End Try
@@ -567,7 +569,7 @@ Public Class PPC_E
                             "values ({1},{2},1,{3},{4},?,{5},{6},{7})", vfp_tab_nm, key_m_mx1, gat_tar, key_rl1, drw99.Item("key_m2"), key_chq_i, drw99.Item("STATUS"), drw99.Item("key_dg"))
                             cmdF = vfp_cmd(txt_SQL, Convert.ToString(drw99.Item("WAYBILL_NUMBER")))
                             cmdF.ExecuteNonQuery()
-                            txt_to_val(drw99.Item("COMMENT"), key_m1, tanxa1)
+                            txt_to_val(Convert.ToString(drw99.Item("COMMENT")), key_m1, tanxa1)
                             If tanxa1 <> 0 Then
                                 key_m_mx2 = key_m_mx2 + 1
                                 txt_SQL = String.Format("insert into {0} (key_chq,key_zd,tanxa) " & _
@@ -649,7 +651,9 @@ saq_sach_cdom:
                 End If
             End If
             i11 = InStr(txt1, "ობ:")
-            key_m1 = Mid(txt1, i11 + 3)
+            If i11 > 0 Then
+                key_m1 = Mid(txt1, i11 + 3)
+            End If
             txt_to_val = True
         Else
             txt_to_val = False

@@ -23,8 +23,6 @@ Public Class PPCTests
     Public Sub New()
         Directory.CreateDirectory(Path.Combine(device, "My Documents"))
         Environment.SetEnvironmentVariable("RAPI_DEVICE_ROOT", device)
-        ' PPC_E copies the hand-held's file to d:\Distribucia\tmp.sdf, a folder under the working folder here.
-        Directory.CreateDirectory(Path.Combine(root, "d:", "Distribucia"))
         Environment.CurrentDirectory = root
         Directory.CreateDirectory(trip)
         For Each f In Directory.GetFiles(trip, "*.dbf") : File.Delete(f) : Next
@@ -294,6 +292,7 @@ Public Class PPCTests
 
     <Fact>
     Public Sub Exp_shows_the_hand_helds_waybills_shops_and_goods()
+        File.Delete(Path.Combine(Path.GetTempPath(), "tmp.sdf"))
         HandHeld()
         Dim f = Exp()
         f.R_pock.Checked = True
@@ -304,7 +303,10 @@ Public Class PPCTests
         Assert.Equal({"0000001", "0000002"}, f.Dgw_zed.Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells("DataGridViewTextBoxColumn3").Value).Trim()))
         Assert.Equal(2, f.Dgw_shops.Rows.Count)
         Assert.Equal(2, f.Dgw_saq.Rows.Count)
-        Assert.True(File.Exists(Path.Combine(root, "d:", "Distribucia", "tmp.sdf")))
+        Assert.True(File.Exists(Path.Combine(Path.GetTempPath(), "tmp.sdf")))
+        Click(f.Button1)                           ' loading again replaces what the first load read
+        Assert.Empty(Messages)
+        Assert.Equal(2, f.Dgw_zed.Rows.Count)
     End Sub
 
     <Fact>
