@@ -123,7 +123,7 @@ Public Class Mtavari
         T_pass.Text = ""
         T_baza.Text = DataGridView1.Rows(cr_in3).Cells("baza").Value
         T_ini_fl.Text = DataGridView1.Rows(cr_in3).Cells("ini_fl").Value
-        T_flg_ufl.Text = ""
+        T_flg_ufl.Text = CType(DataGridView1.Rows(cr_in3).DataBoundItem, DataRowView)("flg_ufl").ToString
         Ch_enb1.Checked = DataGridView1.Rows(cr_in3).Cells("enb1").Value
         Ch_admin_ufl.Checked = DataGridView1.Rows(cr_in3).Cells("admin_ufl").Value
         Ch_red_ufl.Checked = DataGridView1.Rows(cr_in3).Cells("red_ufl").Value
@@ -417,6 +417,7 @@ Public Class Mtavari
             objSub = objKey
             objSub.OpenSubKey("SOFTWARE\FENLEREN\" & mseqcia & "\" & mgankof, True)
             objSub.SetValue(myKey, mValue)
+            objSub.Close()
             objSub = Nothing
             My_Save_Setting = True
 
@@ -432,10 +433,11 @@ Public Class Mtavari
         Dim objKey As Microsoft.Win32.RegistryKey
         Dim objSub As Microsoft.Win32.RegistryKey
         Try
-            objKey = Microsoft.Win32.Registry.CurrentUser.CreateSubKey("SOFTWARE\FENLEREN\" & mseqcia & "\" & mgankof)
+            objKey = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("SOFTWARE\FENLEREN\" & mseqcia & "\" & mgankof)
+            If objKey Is Nothing Then Exit Function
             objSub = objKey
-            objSub.OpenSubKey("SOFTWARE\FENLEREN\" & mseqcia & "\" & mgankof, True)
             My_Get_Setting = objSub.GetValue(myKey, mValue)
+            objSub.Close()
             objSub = Nothing
         Catch
         End Try

@@ -112,6 +112,8 @@ Public Class DalrivexTests
         CreateTable()
         AddUser("a", "gio", "secret")
         AddUser("b", "nino", "pw")
+        Fox(program, "UPDATE users SET flg_ufl='abc' WHERE user='nino'")
+        CallPrivate(form, "upd_tbl")
         Assert.Equal(True, form.DataGridView1.Rows(1).Cells("enb1").FormattedValue)
         Assert.Equal(False, form.DataGridView1.Rows(1).Cells("admin_ufl").FormattedValue)
         Pick(1)
@@ -125,6 +127,7 @@ Public Class DalrivexTests
         Assert.Equal(0, nino("enb1"))
         Assert.Equal(False, form.DataGridView1.Rows(1).Cells("enb1").FormattedValue)
         Assert.Equal("E:\other\", nino("baza"))
+        Assert.Equal("abc", Trim(nino("flg_ufl")))
         Assert.Equal("pw", New DALRIVEX.Simple3Des("ENCRYPTION_KEY_PLACEHOLDER").DecryptData(nino("pass")))
         Pick(1)
         form.T_pass.Text = "new"
