@@ -236,8 +236,8 @@ Partial Public Class MyData
                         Next
 
                         ' Reached only when both queries and both loops completed without
-                        ' throwing.
-                        get_e = False
+                        ' throwing. A record that failed conversion keeps get_e True.
+                        get_e = (msg1 <> "")
                     Else
                         ' With no orders, the reply reports -10 with the no-records message, and
                         ' the goods query is skipped.
