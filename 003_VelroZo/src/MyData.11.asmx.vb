@@ -147,7 +147,7 @@ Partial Public Class MyData
                                 no_err = True
                             End Try
                         Next
-                        no_err = False
+                        no_err = (msgTXT <> "")
                     Else
                         no_err = True
                         ' No movements for the product yields -10 with this message.
@@ -312,7 +312,7 @@ Public Function Get_Brunva_sq_sh(ByVal rs_us As String, ByVal rs_ps As String, B
                                     no_err = True
                                 End Try
                             Next
-                            no_err = False
+                            no_err = (msgTXT <> "")
                         Else
                             no_err = True
                             msgTXT = "მოცემული საქონლის ჩანაწერები ვერ მოინახა"
@@ -321,6 +321,7 @@ Public Function Get_Brunva_sq_sh(ByVal rs_us As String, ByVal rs_ps As String, B
 
                 Catch ex As Exception
                     msgTXT = ex.Message
+                    no_err = True
                 Finally
                     ' Closed on every path, whether the lookups succeed or throw.
                     vfp_con.Close()
