@@ -388,7 +388,7 @@ last1:
         Return ss
     End Function
     Private Function My_Get_Setting(ByVal mseqcia As String, ByVal mgankof As String, ByVal myKey As String, ByVal mValue As String) As String
-        Dim MySubKey As RegistryKey
+        Dim MySubKey As RegistryKey = Nothing
         Dim mSetting As String = mValue
         If mseqcia.Length = 0 Then
             mseqcia = "DALRIVEX"
@@ -397,12 +397,14 @@ last1:
             mgankof = "setting"
         End If
         Try
-            MySubKey = Registry.CurrentUser.CreateSubKey("SOFTWARE\FENLEREN\" & mseqcia & "\" & mgankof)
+            MySubKey = Registry.CurrentUser.OpenSubKey("SOFTWARE\FENLEREN\" & mseqcia & "\" & mgankof)
             With MySubKey
                 MySubKey.OpenSubKey("SOFTWARE\FENLEREN\" & mseqcia & "\" & mgankof, True)
                 mSetting = CStr(.GetValue(myKey, mValue))
             End With
         Catch
+        Finally
+            If MySubKey IsNot Nothing Then MySubKey.Close()
         End Try
         Return mSetting
     End Function
