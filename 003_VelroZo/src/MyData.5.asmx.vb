@@ -152,7 +152,11 @@ Partial Public Class MyData
 
                 If rt_values.Trim.Length > 0 Then
                     Dim s_k_tmp = svl_knt.Split("|")
-                    If s_k_tmp.Length <> 2 Then Exit Try
+                    If s_k_tmp.Length <> 2 Then
+                        xrt_objects_p.Elements("Status").Value = -9
+                        xrt_objects_p.Elements("Err_msg").Value = "არასწორი პარამეტრი: svl_knt"
+                        Exit Try
+                    End If
                     sql_txt = String.Format("SELECT MAX({1}) {1} FROM {0}", s_k_tmp(0), s_k_tmp(1))
                     dcD = New OleDbCommand(sql_txt, vfp_con)
                     Dim next_key_zd As Integer = dcD.ExecuteScalar
@@ -214,11 +218,11 @@ Partial Public Class MyData
                 dcD = New OleDbCommand("SET DELETED OFF", vfp_con)
                 dcD.ExecuteNonQuery()
 
-                dcD = New OleDbCommand("SELECT max(key_zd) key_zd FROM synotec", vfp_con)
+                dcD = New OleDbCommand("SELECT NVL(max(key_zd),0) key_zd FROM synotec", vfp_con)
                 Dim next_key_zd As Integer = dcD.ExecuteScalar
-                dcD = New OleDbCommand("SELECT max(key_zd) key_zd FROM qseli", vfp_con)
+                dcD = New OleDbCommand("SELECT NVL(max(key_zd),0) key_zd FROM qseli", vfp_con)
                 Dim next_key_sk As Integer = dcD.ExecuteScalar
-                dcD = New OleDbCommand("SELECT max(key_chq) key_chq FROM qseli", vfp_con)
+                dcD = New OleDbCommand("SELECT NVL(max(key_chq),0) key_chq FROM qseli", vfp_con)
                 Dim next_key_chq As Integer = dcD.ExecuteScalar + 1
 
                 next_key_zd = IIf(next_key_zd < next_key_sk, next_key_sk, next_key_zd) + 1
@@ -242,7 +246,7 @@ Partial Public Class MyData
                 Dim sk As Object = dcD.ExecuteScalar()
 
                 trD = vfp_con.BeginTransaction
-                If y Is Nothing And y Is Nothing Then
+                If y Is Nothing Or sk Is Nothing Then
                     sql_txt = "INSERT INTO synotec (key_zd,date,oper,synotec_nom,key_gm,key_mk,time,stat_nt) VALUES ({0},{1},{2},'{3}',{4},{5},{6},1)"
                     sql_txt = String.Format(sql_txt, next_key_zd, date_, 22, conv_geo_times_b("აფასება"), key_gm, key_mk, time_d)
                     dcD = New OleDbCommand(sql_txt, vfp_con, trD)
@@ -314,11 +318,11 @@ Partial Public Class MyData
                 dcD = New OleDbCommand("SET DELETED OFF", vfp_con)
                 dcD.ExecuteNonQuery()
 
-                dcD = New OleDbCommand("SELECT max(key_zd) key_zd FROM synotec", vfp_con)
+                dcD = New OleDbCommand("SELECT NVL(max(key_zd),0) key_zd FROM synotec", vfp_con)
                 Dim next_key_zd As Integer = dcD.ExecuteScalar
-                dcD = New OleDbCommand("SELECT max(key_zd) key_zd FROM qseli", vfp_con)
+                dcD = New OleDbCommand("SELECT NVL(max(key_zd),0) key_zd FROM qseli", vfp_con)
                 Dim next_key_sk As Integer = dcD.ExecuteScalar
-                dcD = New OleDbCommand("SELECT max(key_chq) key_chq FROM qseli", vfp_con)
+                dcD = New OleDbCommand("SELECT NVL(max(key_chq),0) key_chq FROM qseli", vfp_con)
                 Dim next_key_chq As Integer = dcD.ExecuteScalar + 1
 
                 next_key_zd = IIf(next_key_zd < next_key_sk, next_key_sk, next_key_zd) + 1
@@ -336,7 +340,7 @@ Partial Public Class MyData
                     dcD = New OleDbCommand(sql_txt, vfp_con, trD)
                     dcD.ExecuteNonQuery()
 
-                    sql_txt = String.Format("INSERT INTO qseli (key_chq,key_zd,tanxa,time) VALUES ({0},{1},{2},DATETIME())", next_key_chq, next_key_zd, xmlElem.Item("tanxa").InnerText)
+                    sql_txt = String.Format("INSERT INTO qseli (key_chq,key_zd,tanxa,time) VALUES ({0},{1},{2},DATETIME())", next_key_chq, next_key_zd, Decimal.Parse(xmlElem.Item("tanxa").InnerText, InvariantCulture).ToString(InvariantCulture))
                     dcD = New OleDbCommand(sql_txt, vfp_con, trD)
                     dcD.ExecuteNonQuery()
                     next_key_zd += 1 : next_key_chq += 1
