@@ -58,10 +58,10 @@ Partial Public Class MyData
         Dim tc As DataTable
         tc = New DataTable
         vfp_con = New OleDbConnection("Provider=VFPOLEDB.1;Data Source=" & us_dir1)
-        vfp_con.Open()
 
 
         Try
+            vfp_con.Open()
             ' With DELETED ON, FoxPro hides rows that are marked deleted, so such users are never
             ' returned.
             dcD = New OleDb.OleDbCommand("SET DELETED ON", vfp_con)
@@ -130,8 +130,8 @@ Ide_pos:
                                 ' Values are formatted by their runtime type. A Date becomes
                                 ' two-digit day.month.four-digit year, a String is trimmed, and a
                                 ' Decimal or Double uses "G" in culture1, so 1.5 shows as 1,5
-                                ' under a comma culture. Anything else is assigned through an
-                                ' implicit conversion.
+                                ' under a comma culture. A null leaves the field empty, and
+                                ' anything else is assigned through an implicit conversion.
                                 If TypeOf drc(col_name(l_pos)) Is Date Then
                                     dt1 = drc(col_name(l_pos))
                                     el_2.Elements(col_name(l_pos)).Value = dt1.ToString("dd.MM.yyyy")
@@ -144,7 +144,7 @@ Ide_pos:
                                         Else
                                             If TypeOf drc(col_name(l_pos)) Is Double Then
                                                 el_2.Elements(col_name(l_pos)).Value = CDbl(drc(col_name(l_pos))).ToString("G", culture1)
-                                            Else
+                                            ElseIf Not IsDBNull(drc(col_name(l_pos))) Then
                                                 el_2.Elements(col_name(l_pos)).Value = drc(col_name(l_pos))
                                             End If
                                         End If
@@ -270,7 +270,7 @@ GO_OUT:
                 If n_msge.Length > 0 Then
                     ret_el.Elements("Status").Value = -2
 
-                    ret_el.Elements("Err_msg").Value = n_msge.Substring(1)
+                    ret_el.Elements("Err_msg").Value = n_msge.Substring(2)
                 End If
 
             Else
