@@ -350,17 +350,16 @@ Public Class PPC_I
                 End If
             End If
 
-            bazis_sheqmna(bz1_nm1)
-
             cur_dg1 = 1
             Dim dg1(1) As Boolean
 
             If ok_srch1 Then
-                con_str1 = "Data Source=" & bz1_nm1 & ";Encrypt Database=True;File Mode=Exclusive;Persist Security Info=False;"
-                conn = New SqlCeConnection(con_str1)
-
                 If MsgBox("გაფრთხილებთ! პოკეტში ყველა გატარებული მონაცემი განადგურდება!!!" & vbNewLine & _
                           "გავაგრძელო?!", MsgBoxStyle.Exclamation + MsgBoxStyle.YesNo, "დადასტურება") = vbYes Then
+
+                    bazis_sheqmna(bz1_nm1)
+                    con_str1 = "Data Source=" & bz1_nm1 & ";Encrypt Database=True;File Mode=Exclusive;Persist Security Info=False;"
+                    conn = New SqlCeConnection(con_str1)
 
                     If Chk_nsh1.Checked Then
                         fl_gad1 = False
@@ -442,6 +441,7 @@ Public Class PPC_I
                                 End If
                             Next
                         Catch ex As Exception
+                            fl_gad1 = False
                             MsgBox(ex.Message & vbNewLine & ex.StackTrace)
                             i = 1
                         Finally
@@ -479,6 +479,8 @@ Public Class PPC_I
                                 Catch ex As Exception
                                     MsgBox(ex.Message & vbNewLine & ex.StackTrace)
                                     i = 1
+                                    fl_gad2 = False
+                                    Exit For
                                 End Try
                             Next
 
@@ -961,9 +963,12 @@ Public Class PPC_I
                     Dim requestStream As System.IO.Stream = Ftp_user.GetRequestStream()
 
                     ' Write the file contents to the request stream.
-                    requestStream.Write(fileContents, 0, fileContents.Length)
-                    requestStream.Close()
-                    requestStream.Dispose()
+                    Try
+                        requestStream.Write(fileContents, 0, fileContents.Length)
+                    Finally
+                        requestStream.Close()
+                        requestStream.Dispose()
+                    End Try
                 Catch ex3 As Exception
                     ftp_mes1 = ex3.Message & vbNewLine & ex3.StackTrace
                 End Try
