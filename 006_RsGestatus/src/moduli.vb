@@ -756,7 +756,9 @@ Module moduli
                         defined_me = True
                         While drdr_ac.Read
                             defined_me = False
-                            rez_st = drdr_ac(0)
+                            If wtmp_nd.Item("ID").InnerText = err_nm Then
+                                rez_st = drdr_ac(0)
+                            End If
                         End While
                         drdr_ac.Close()
                         drdr_ac.Dispose()
