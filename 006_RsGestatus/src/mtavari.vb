@@ -466,7 +466,7 @@ Public Class mtavari
                                                 t_zd_id1.Clear()
                                                 daP1.Fill(t_zd_id1)
                                                 If t_zd_id1.Rows.Count = 0 Then
-                                                    tanx_ay = Math.Abs(tanx_ay + IIf(CInt(xm3("TYPE").InnerText) = 5, -1, 1) * CDbl(xm3("FULL_AMOUNT").InnerText))
+                                                    tanx_ay = tanx_ay + IIf(CInt(xm3("TYPE").InnerText) = 5, -1, 1) * CDbl(xm3("FULL_AMOUNT").InnerText)
                                                     nm_1 += 1
                                                     ReDim Preserve t_nm_1(nm_1), c_nm_1(nm_1)
                                                     t_nm_1(nm_1) = xm3("ID").InnerText
@@ -514,7 +514,7 @@ Public Class mtavari
                                 End If
                             Next
                         Else
-                            If daxrili_zd IsNot Nothing Then
+                            If daxrili_zd Is Nothing Then
                                 row1("shen") = "ვერ მოინახა შემოსავლის ზედნადები"
                             Else
                                 If Not flg_1 Then
@@ -572,8 +572,8 @@ Public Class mtavari
                                     End If
                                 End If
                             Else
+                                v1 = 1
                                 For i As Integer = 1 To t_nm_1.Length - 1
-                                    v1 = 1
                                     If c_nm_1(i) = 0 Then
                                         If Prox_zd.confirm_waybill(RS_su1, RS_sp1, t_nm_1(i)) Then
                                             v1 *= 1
@@ -789,7 +789,7 @@ Public Class mtavari
                                     Else
                                         CmD = New OleDb.OleDbCommand("SELECT MIN(key_p) k_p FROM produqti WHERE key_p>0 AND ak_ktg", VFP_con)
                                         Dim k_p As Object = CmD.ExecuteScalar
-                                        If k_p Is Nothing Then
+                                        If k_p Is Nothing OrElse IsDBNull(k_p) Then
                                             nm = -1
                                             mimdz_err &= "ფასდამახინჯების კოდი ვერ მოინახა. "
                                         Else
@@ -1179,7 +1179,7 @@ Public Class mtavari
                                             If dr1dt2("err_vl") = 0 Then
                                                 err_vl22 = True
                                                 mimd_err = True
-                                                mimdz_err = "აღმოჩენილია აუტვირთავი საქონელი; "
+                                                mimdz_err &= "აღმოჩენილია აუტვირთავი საქონელი; "
                                                 mimd_err = True
                                                 Exit For
                                             End If
