@@ -30,6 +30,9 @@ Public Class LoginForm1
                 If CheckBox1.Checked Then
                     writeIni(fl_nm_ini, "Def_Us", "pass", wrapper.EncryptData(Trim(RS_sp1)))
                     writeIni(fl_nm_ini, "users", "us_ps" & Trim(indx1.ToString), wrapper.EncryptData(Trim(RS_sp1)))
+                Else
+                    writeIni(fl_nm_ini, "Def_Us", "pass", "")
+                    writeIni(fl_nm_ini, "users", "us_ps" & Trim(indx1.ToString), "")
                 End If
                 writeIni(fl_nm_ini, "Def_Us", "Pass_Save", (CheckBox1.Checked).ToString)
                 writeIni(fl_nm_ini, "users", "us_P_ck" & Trim(indx1.ToString), (CheckBox1.Checked).ToString)
@@ -69,10 +72,14 @@ Public Class LoginForm1
         ' saved password is loaded.
         TextBox1.Text = ""
         PasswordTextBox.Text = ""
-        CheckBox1.Checked = True
-        PasswordTextBox.Text = wrapper.DecryptData(Trim((ini.ReadString("Def_Us", "pass", "")).Trim))
-        ' The placeholder is never copied, so the hidden box keeps the decrypted password.
-        TextBox1.Text = "paroli shenaxulia"
+        If ini.ReadString("Def_Us", "Pass_Save", "True") Then
+            CheckBox1.Checked = True
+            PasswordTextBox.Text = wrapper.DecryptData(Trim((ini.ReadString("Def_Us", "pass", "")).Trim))
+            ' The placeholder is never copied, so the hidden box keeps the decrypted password.
+            TextBox1.Text = "paroli shenaxulia"
+        Else
+            CheckBox1.Checked = False
+        End If
 
         CheckBox2.Checked = True
 
