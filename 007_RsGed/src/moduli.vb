@@ -522,7 +522,7 @@ Module moduli
             Dim is_nom_err As Integer = CInt(tmp_nd1("STATUS").InnerText)
             Dim id_t1 As Long = 0
             If is_nom_err < 0 Then
-                flg_err1 -= 1
+                flg_err1 += 1
                 Dim erni2 As Integer
                 erni2 = 0
                 err_txt1 = err_txt1 & vbCrLf & error_val_search(is_nom_err.ToString, "")
@@ -968,7 +968,7 @@ Module moduli
             Dim is_nom_err As Integer = CInt(tmp_nd1("STATUS").InnerText)
             Dim id_t1 As Long = 0
             If is_nom_err < 0 Then
-                flg_err1 -= 1
+                flg_err1 += 1
                 Dim erni2 As Integer
                 erni2 = 0
                 err_txt1 = err_txt1 & vbCrLf & error_val_search(is_nom_err.ToString, "")
@@ -1129,6 +1129,10 @@ Module moduli
                 flags1 = False
             End If
         Else
+            RS_su1 = ini.ReadString("Def_Us", "user", "")
+            RS_un_id1 = Val(ini.ReadString("Def_Us", "un_id", ""))
+            rs_s_user_id1 = Val(ini.ReadString("Def_Us", "s_user_id1", ""))
+            RS_sp1 = wrapper.DecryptData(Trim(ini.ReadString("Def_Us", "pass", "")))
             flags1 = shem11()
         End If
         vfp__dz_dir = ini.ReadString("path", "DirSrv", pp1 & "\data")
@@ -1184,6 +1188,7 @@ Module moduli
     Public Function fnd_cfr1(ByRef txt_fnd1 As String) As Double
         Dim cfr1 As Double = 0
         Dim ex1 As Boolean
+        Dim cfr_txt1 As String = ""
         Try
             ex1 = False
             For i1 = 1 To txt_fnd1.Length
@@ -1192,13 +1197,14 @@ Module moduli
                     If Not ex1 Then
                         ex1 = True
                     End If
-                    cfr1 = cfr1.ToString & s1
+                    cfr_txt1 = cfr_txt1 & s1
                 Else
                     If ex1 Then
                         Exit For
                     End If
                 End If
             Next
+            cfr1 = Val(cfr_txt1)
         Catch ex As System.Exception
 
         End Try
@@ -1306,7 +1312,7 @@ Module moduli
                         flg3 = True
                         Do While drdr_ac.Read
                             flg3 = False
-                            error_val_search = drdr_ac(0)
+                            If tmp_nd_c0("ID").InnerText = err_nm Then error_val_search = drdr_ac(0)
                         Loop
                         drdr_ac.Close()
                         drdr_ac.Dispose()
