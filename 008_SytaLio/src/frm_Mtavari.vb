@@ -6,11 +6,11 @@ Public Class frm_Mtavari
     Dim msg2 As String = ""
     Dim flg_vl1 As Boolean = True
     ''' <summary>
-    ''' Closing the window hides it to the tray instead. It really closes only when minimized or
-    ''' when frm_close is set.
+    ''' Closing the window hides it to the tray instead. It really closes when minimized, when
+    ''' frm_close is set, or when Windows logs off or shuts down.
     ''' </summary>
     Private Sub frm_Mtavari_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
-        If (Me.WindowState = FormWindowState.Minimized) Or frm_close Then
+        If (Me.WindowState = FormWindowState.Minimized) Or frm_close Or e.CloseReason = CloseReason.WindowsShutDown Then
             e.Cancel = False
         Else
             e.Cancel = True
@@ -53,8 +53,8 @@ Public Class frm_Mtavari
             Timer1.Enabled = True
         End If
         init_my()
-        ' Both tax service timers depend on flg_rs1 alone, even when other accounts are turned on.
-        If flg_rs1 Then
+        ' Both tax service timers start when any account is turned on.
+        If flg_rs1 Or flg_rs2 Or flg_rs3 Or flg_rs4 Or flg_rs5 Then
             Timer2.Enabled = True
             Timer3.Enabled = True
         End If
@@ -155,11 +155,10 @@ Public Class frm_Mtavari
                     End Try
 
                     bz_init(crt_bz.Trim)
-                    ' The open sits outside the inner Try, so a failed open skips every database
-                    ' after this one.
-                    conn.Open()
-
+                    ' The open sits inside the inner Try, so a failed open skips only this
+                    ' database.
                     Try
+                        conn.Open()
                         dAd = New OleDb.OleDbDataAdapter("SELECT key_rl FROM zedds WHERE arx=0 and srv_rd1>0 GROUP BY key_rl", conn)
                         dAd.Fill(dt_zedds)
                         ' Each row overwrites the balloon and tray text, so only the last row is
@@ -187,7 +186,7 @@ Public Class frm_Mtavari
                         Next
 
                     Catch ex As Exception
-
+                        Me.lbl_error.Text = Microsoft.VisualBasic.Left(ex.Message, 40)
                     Finally
                         ' Runs even when a query fails, so the next database can reuse conn.
                         conn.Close()
@@ -216,7 +215,7 @@ Public Class frm_Mtavari
             ' The windows are checked in order, so when they overlap the last matching one sets
             ' the interval. Outside every window the interval keeps its last value.
             If flg_tm2 Then
-                If dt.Hour >= Int_tmstr2.Hour And dt.Hour < Int_tmstp2.Hour And Me.T_msg.Text.Trim.Length = 0 Then
+                If dt.Hour >= Int_tmstr2.Hour And dt.Hour < Int_tmstp2.Hour Then
                     If Me.T_msg.Text.Trim.Length = 0 Then
                         Me.Timer1.Interval = Int_Vl2 * 1000 * 60
                     Else
@@ -226,7 +225,7 @@ Public Class frm_Mtavari
             End If
 
             If flg_tm3 Then
-                If dt.Hour >= Int_tmstr3.Hour And dt.Hour < Int_tmstp3.Hour And Me.T_msg.Text.Trim.Length = 0 Then
+                If dt.Hour >= Int_tmstr3.Hour And dt.Hour < Int_tmstp3.Hour Then
                     If Me.T_msg.Text.Trim.Length = 0 Then
                         Me.Timer1.Interval = Int_Vl3 * 1000 * 60
                     Else
@@ -236,8 +235,8 @@ Public Class frm_Mtavari
                 End If
             End If
         Catch ex As Exception
-            ' Any failure, including a database that will not open, sets a 30 minute retry and
-            ' shows the first 40 characters of the error.
+            ' Any other failure sets a 30 minute retry and shows the first 40 characters of the
+            ' error.
             Me.Timer1.Interval = 30 * 1000 * 60
             Me.lbl_error.Text = Microsoft.VisualBasic.Left(ex.Message, 40)
         End Try
@@ -263,27 +262,31 @@ Public Class frm_Mtavari
         ' Looks back 72 hours, so a run at noon Friday covers from noon Tuesday.
         Dim begin_date As Date? = DateAdd(DateInterval.Hour, -72, DateTime.Now)
 
-        xml1 = prox_zd.get_buyer_waybills_ex(RS_su1, RS_sp1, "", "", "", "", begin_date, end_date, _
-                                                            Nothing, Nothing, "", Nothing, Nothing, Nothing, "", Nothing, Nothing, "", "", "0")
-        ' A STATUS element at the top of the reply makes the check return False. Otherwise any
-        ' waybill with a STATUS above zero counts, and the first one found ends the scan.
-        If xml1.ChildNodes.Count > 0 Then
-            Try
-                STATUS = xml1.Item("STATUS").InnerText
-                rs_cham = False
-                Return False
-            Catch
-                STATUS = 0
-            End Try
-            If STATUS = 0 Then
-                For Each node As System.Xml.XmlNode In xml1.ChildNodes
-                    If node.Item("STATUS").InnerText > 0 Then
-                        rs_cham = True
-                        Return True
-                    End If
-                Next
+        Try
+            xml1 = prox_zd.get_buyer_waybills_ex(RS_su1, RS_sp1, "", "", "", "", begin_date, end_date, _
+                                                                Nothing, Nothing, "", Nothing, Nothing, Nothing, "", Nothing, Nothing, "", "", "0")
+            ' A STATUS element at the top of the reply makes the check return False. Otherwise any
+            ' waybill with a STATUS above zero counts, and the first one found ends the scan.
+            If xml1.ChildNodes.Count > 0 Then
+                Try
+                    STATUS = xml1.Item("STATUS").InnerText
+                    rs_cham = False
+                    Return False
+                Catch
+                    STATUS = 0
+                End Try
+                If STATUS = 0 Then
+                    For Each node As System.Xml.XmlNode In xml1.ChildNodes
+                        If node.Item("STATUS").InnerText > 0 Then
+                            rs_cham = True
+                            Return True
+                        End If
+                    Next
+                End If
             End If
-        End If
+        Catch ex As Exception
+            Me.lbl_error.Text = Microsoft.VisualBasic.Left(ex.Message, 40)
+        End Try
         rs_cham = False
         Return False
     End Function

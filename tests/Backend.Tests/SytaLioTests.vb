@@ -271,14 +271,14 @@ Public Class SytaLioTests
     ' Rules the jobs rest on.
 
     <Fact>
-    Public Sub Accounts_are_checked_at_startup_but_the_timers_hang_on_the_first_one()
+    Public Sub Accounts_are_checked_at_startup_and_any_account_starts_the_timers()
         Waybill()
         NoDatabase()
         Account(2, "buyer1", "buyer1pass")
         Using f = Start()
             Assert.Equal("Acc 2 - შემოსავალი:", f.T_rs_msg.Text.Trim())
-            Assert.False(f.Timer2.Enabled)
-            Assert.False(f.Timer3.Enabled)
+            Assert.True(f.Timer2.Enabled)
+            Assert.True(f.Timer3.Enabled)
         End Using
     End Sub
 
@@ -313,7 +313,7 @@ Public Class SytaLioTests
     End Sub
 
     <Fact>
-    Public Sub Database_switched_off_is_skipped_and_one_that_fails_to_open_stops_the_rest()
+    Public Sub Database_switched_off_is_skipped_and_one_that_fails_to_open_is_passed_over()
         NewDatabase()
         Servers("no_such_db|" & Db, "Base X|Base A")
         My_Save_Setting("", "SqlSrv", "chk_1", "False")
@@ -322,8 +322,7 @@ Public Class SytaLioTests
             Assert.DoesNotContain("Base X", f.T_msg.Text)
             My_Save_Setting("", "SqlSrv", "chk_1", "True")
             f.ToolStripButton2.PerformClick()
-            Assert.Equal("", f.T_msg.Text)
-            Assert.Equal(30 * 1000 * 60, f.Timer1.Interval)
+            Assert.Contains("Base A - ზედნადებები: 101", f.T_msg.Text)
             Assert.NotEqual("", f.lbl_error.Text)
         End Using
     End Sub
