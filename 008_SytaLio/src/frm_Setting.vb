@@ -318,7 +318,7 @@ Public Class frm_Setting
         End If
 
         If Not IsNumeric(tf(0)) Then
-            tf(1) = "00"
+            tf(0) = "00"
         End If
         ' Non-numeric minutes are replaced with "00". The hour part is only padded, never
         ' range-checked, so "25:70" passes through unchanged.
