@@ -113,7 +113,9 @@ Public Class frm_status
     End Sub
 
     Private Sub bt_snd1_Click(sender As System.Object, e As System.EventArgs) Handles bt_snd1.Click
+        If frm_cl1 Then Exit Sub
         bt_snd1.Enabled = False
+        frm_cl1 = True
         ' Value builds up across runs, so it is reset; Maximum stays at the row count.
         ToolStripProgressBar1.Value = 0
         Par_1 = 112
@@ -121,6 +123,8 @@ Public Class frm_status
     End Sub
 
     Private Sub bt_cont_Click(sender As System.Object, e As System.EventArgs) Handles bt_cont.Click
+        If frm_cl1 Then Exit Sub
+        frm_cl1 = True
         Par_1 = 113
         ToolStripProgressBar1.Value = 0
         Timer1.Enabled = True
