@@ -270,7 +270,7 @@ Module moduli
                 ' The buyer name is fetched from the first waybill only when the local client name
                 ' is under 7 characters and key_mk is exactly 11.
                 If Len(Trim(cr_rw1("name_mk"))) < 7 And Len(Trim(cr_rw1("key_mk"))) = 11 Then
-                    Dim xml_zd As XmlNode = Prox_zd.get_waybill(RS_su1, RS_sp1, tab_zd1(0)("rsge"))
+                    Dim xml_zd As XmlNode = Prox_zd.get_waybill(RS_su1, RS_sp1, tab_zd1.Rows(0)("rsge"))
                     Dim s_buyer_name As String = ""
                     ' A failure while reading the buyer name or updating klients is ignored, and
                     ' the upload continues.
@@ -299,7 +299,7 @@ Module moduli
                     Next
                     ' VB's And does not short-circuit, so every delete and save call is still made
                     ' after an earlier one failed. The flag only records that some call failed.
-                    If sxv_da_foo Then mzad_CmpAr1 = mzad_CmpAr1 And Proxy.delete_ntos_invoices_inv_nos(dk_f_nmb, row1("ID"), dk_f_nmb, RS_su1, RS_sp1)
+                    If sxv_da_foo Then mzad_CmpAr1 = mzad_CmpAr1 And Proxy.delete_ntos_invoices_inv_nos(RS_dek_un1, row1("ID"), dk_f_nmb, RS_su1, RS_sp1)
                 Next
                 For Each row2 As DataRow In tab_zd1.Rows
                     If row2("flg1") Then mzad_CmpAr1 = mzad_CmpAr1 And Proxy.save_ntos_invoices_inv_nos(dk_f_nmb, RS_dek_un1, conv_geoTimes(Trim(row2("synotec_nom"))), row2("date"), RS_su1, RS_sp1)
