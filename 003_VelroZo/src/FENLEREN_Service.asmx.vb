@@ -57,11 +57,11 @@ Partial Public Class MyData
                 dcD = New OleDbCommand("SET DELETED OFF", vfp_con) : dcD.ExecuteNonQuery()
 #End Region
 #Region "Exctract parametrs"
-                dcD = New OleDbCommand("SELECT max(key_zd) key_zd FROM synotec", vfp_con) : Dim k1 As Integer = dcD.ExecuteScalar()
-                dcD = New OleDbCommand("SELECT max(key_zd) key_zd FROM qseli", vfp_con) : Dim k2 As Integer = dcD.ExecuteScalar()
+                dcD = New OleDbCommand("SELECT NVL(max(key_zd),0) key_zd FROM synotec", vfp_con) : Dim k1 As Integer = dcD.ExecuteScalar()
+                dcD = New OleDbCommand("SELECT NVL(max(key_zd),0) key_zd FROM qseli", vfp_con) : Dim k2 As Integer = dcD.ExecuteScalar()
                 ' key_chq0 is incremented again before each line is written, so with a max key_chq
                 ' of 100 the first line gets 102.
-                dcD = New OleDbCommand("SELECT max(key_chq) key_chq FROM qseli", vfp_con) : Dim key_chq0 As Integer = dcD.ExecuteScalar() + 1
+                dcD = New OleDbCommand("SELECT NVL(max(key_chq),0) key_chq FROM qseli", vfp_con) : Dim key_chq0 As Integer = dcD.ExecuteScalar() + 1
 
                 ' Takes the larger max across synotec and qseli, e.g. 40 and 42 gives key_zd 43.
                 Dim key_zd As Integer = IIf(k1 < k2, k2, k1) + 1

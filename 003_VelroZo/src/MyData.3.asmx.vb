@@ -179,7 +179,7 @@ Partial Public Class MyData
                         dcD = New OleDbCommand("SELECT max(key_p) k_p FROM produqti", vfp_con)
 
                         Dim kp1 As Object = dcD.ExecuteScalar
-                        If IsNothing(kp1) Then
+                        If IsNothing(kp1) OrElse IsDBNull(kp1) Then
                         Else
                             R_in = CInt(kp1)
                         End If
