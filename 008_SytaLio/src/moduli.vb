@@ -95,6 +95,7 @@ Module moduli
             objSub = objKey
             objSub.OpenSubKey("SOFTWARE\FENLEREN\" & mseqcia & "\" & mgankof, True)
             objSub.SetValue(myKey, mValue)
+            objSub.Close()
             objSub = Nothing
             My_Save_Setting = True
 
@@ -110,10 +111,11 @@ Module moduli
         Dim objKey As Microsoft.Win32.RegistryKey
         Dim objSub As Microsoft.Win32.RegistryKey
         Try
-            objKey = Microsoft.Win32.Registry.CurrentUser.CreateSubKey("SOFTWARE\FENLEREN\" & mseqcia & "\" & mgankof)
+            objKey = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("SOFTWARE\FENLEREN\" & mseqcia & "\" & mgankof)
+            If objKey Is Nothing Then Exit Function
             objSub = objKey
-            objSub.OpenSubKey("SOFTWARE\FENLEREN\" & mseqcia & "\" & mgankof, True)
             My_Get_Setting = objSub.GetValue(myKey, mValue)
+            objSub.Close()
             objSub = Nothing
         Catch
         End Try
