@@ -48,7 +48,7 @@ Partial Public Class MyData
         ' text is the FoxPro data folder used as the Data Source below.
         Dim SIA As String() = get_dir(rs_us, rs_ps).Split("|")
         Dim SIA1 As XElement
-        Dim no_err As Boolean = True
+        Dim is_err As Boolean = True
         If CInt(SIA(0)) < 0 Then
             'მთავარი შეცდომა
             Root.<STATUS>.Value = CInt(SIA(0))
@@ -71,7 +71,7 @@ Partial Public Class MyData
 
                     dt1m1 = New DataTable
                     ' If no product has this key_p, dt1m1(0) throws, the outer Catch stores the
-                    ' exception text, and because no_err is still True the reply is -10.
+                    ' exception text, and because is_err is still True the reply is -10.
                     daD = New OleDb.OleDbDataAdapter(String.Format("SELECT bar_kod,name FROM produqti WHERE key_p={0}", ID_P), vfp_con)
 
 
@@ -144,12 +144,12 @@ Partial Public Class MyData
                             Catch ex As Exception
                                 SIA1.<STATUS>.Value = "-1"
                                 msgTXT = "შეცდომა ჩანაწერში"
-                                no_err = True
+                                is_err = True
                             End Try
                         Next
-                        no_err = (msgTXT <> "")
+                        is_err = (msgTXT <> "")
                     Else
-                        no_err = True
+                        is_err = True
                         ' No movements for the product yields -10 with this message.
                         msgTXT = "მოცემული საქონლის ჩანაწერები ვერ მოინახა"
                     End If
@@ -160,7 +160,7 @@ Partial Public Class MyData
                     ' The connection is closed on every path once it was opened.
                     vfp_con.Close()
                 End Try
-                If no_err Then
+                If is_err Then
                     'შეცდომა ჩანაწერში
                     Root.<STATUS>.Value = "-10"
                     Root.<ERR_MSG>.Value = msgTXT
@@ -211,7 +211,7 @@ Public Function Get_Brunva_sq_sh(ByVal rs_us As String, ByVal rs_ps As String, B
 
         Dim SIA As String() = get_dir(rs_us, rs_ps).Split("|")
         Dim SIA1 As XElement
-        Dim no_err As Boolean = True
+        Dim is_err As Boolean = True
         If CInt(SIA(0)) < 0 Then
             'მთავარი შეცდომა
             Root.<STATUS>.Value = CInt(SIA(0))
@@ -228,7 +228,7 @@ Public Function Get_Brunva_sq_sh(ByVal rs_us As String, ByVal rs_ps As String, B
                     dcD = New OleDb.OleDbCommand("SET DELETED ON", vfp_con)
                     dcD.ExecuteNonQuery()
 
-                    no_err = False
+                    is_err = False
                     ' ExecuteScalar returns the first key_m, or Nothing when no supplier has this
                     ' key_kl; a null KEY_KL is searched as an empty string.
                     dcD = New OleDb.OleDbCommand("SELECT key_m FROM momcod WHERE key_kl=?", vfp_con)
@@ -236,11 +236,11 @@ Public Function Get_Brunva_sq_sh(ByVal rs_us As String, ByVal rs_ps As String, B
                     Dim key_mom As Object = dcD.ExecuteScalar
                     If key_mom Is Nothing Then
                         msgTXT = "მომწოდებელი ვერ მოინახა"
-                        no_err = True
+                        is_err = True
                     End If
 
                     Dim key_prod As Object = Nothing
-                    If Not no_err Then
+                    If Not is_err Then
                         ' ID_P is first matched against the rsge column of movement lines, and the
                         ' first matching key_p is used.
                         dcD = New OleDb.OleDbCommand(String.Format("SELECT b.key_p FROM synotec a INNER JOIN qseli b ON a.key_zd=b.key_zd WHERE b.rsge={0}", ID_P), vfp_con)
@@ -256,12 +256,12 @@ Public Function Get_Brunva_sq_sh(ByVal rs_us As String, ByVal rs_ps As String, B
 
                             If key_prod Is Nothing OrElse key_prod = 0 Then
                                 msgTXT = "საქონლი ვერ მოინახა"
-                                no_err = True
+                                is_err = True
                             End If
                         End If
                     End If
 
-                    If Not no_err Then
+                    If Not is_err Then
                         dt1m1 = New DataTable
                         ' The product's bar_kod is aliased to key_kl and sent as SN, while ID
                         ' echoes the caller's ID_P, not the resolved key_p.
@@ -309,24 +309,24 @@ Public Function Get_Brunva_sq_sh(ByVal rs_us As String, ByVal rs_ps As String, B
                                 Catch ex As Exception
                                     SIA1.<STATUS>.Value = "-1"
                                     msgTXT = "შეცდომა ჩანაწერში"
-                                    no_err = True
+                                    is_err = True
                                 End Try
                             Next
-                            no_err = (msgTXT <> "")
+                            is_err = (msgTXT <> "")
                         Else
-                            no_err = True
+                            is_err = True
                             msgTXT = "მოცემული საქონლის ჩანაწერები ვერ მოინახა"
                         End If
                     End If
 
                 Catch ex As Exception
                     msgTXT = ex.Message
-                    no_err = True
+                    is_err = True
                 Finally
                     ' Closed on every path, whether the lookups succeed or throw.
                     vfp_con.Close()
                 End Try
-                If no_err Then
+                If is_err Then
                     'შეცდომა ჩანაწერში
                     Root.<STATUS>.Value = "-10"
                     Root.<ERR_MSG>.Value = msgTXT
