@@ -38,8 +38,8 @@ Public Class RsGestatusTests
 
     ' An active waybill of seller1 (204000001) to buyer1 (204000002) in the stand-in service, one
     ' line of product 4860001; returns its ID.
-    Private Function RsWaybill(amount As Decimal, Optional days As Integer = 0, Optional comment As String = "") As Integer
-        Dim x = <WAYBILL><ID>0</ID><TYPE>3</TYPE><BUYER_TIN>204000002</BUYER_TIN><STATUS>1</STATUS>
+    Private Function RsWaybill(amount As Decimal, Optional days As Integer = 0, Optional comment As String = "", Optional type As Integer = 3) As Integer
+        Dim x = <WAYBILL><ID>0</ID><TYPE><%= type %></TYPE><TRANS_ID>4</TRANS_ID><BUYER_TIN>204000002</BUYER_TIN><STATUS>1</STATUS>
                     <BEGIN_DATE><%= day.AddDays(days).ToString("yyyy-MM-ddT10:00:00") %></BEGIN_DATE>
                     <START_ADDRESS>Tbilisi</START_ADDRESS><END_ADDRESS>Batumi</END_ADDRESS><COMMENT><%= comment %></COMMENT>
                     <GOODS_LIST><GOODS><ID>0</ID><W_NAME>Water</W_NAME><UNIT_ID>1</UNIT_ID><QUANTITY>1</QUANTITY>
@@ -58,7 +58,7 @@ Public Class RsGestatusTests
 
     ' Starts the form as the command line code|from|to would (user's INI beside the program) and
     ' waits until the job has run (OK enabled).
-    Private Function Run(code As Integer, user As String, Optional days As Integer = 1, Optional wait As Boolean = True, Optional allowed As Double = 0) As mtavari
+    Private Function Run(code As Integer, user As String, Optional days As Integer = 1, Optional wait As Boolean = True, Optional allowed As Double = 0, Optional perSeller As Boolean = False) As mtavari
         File.WriteAllText(Path.Combine(Application.StartupPath, "main.ini"),
             "[Def_Us]" & vbLf & "user=" & user & vbLf & "pass=" & moduli.wrapper.EncryptData(user & "pass") & vbLf &
             "[path]" & vbLf & "DirSrv=" & data & vbLf)
@@ -67,6 +67,7 @@ Public Class RsGestatusTests
         SetField(f, "dt_st11", day)
         SetField(f, "dt_st22", day.AddDays(days - 1))
         SetField(f, "par22", allowed)
+        SetField(f, "indm_flg", Not perSeller)
         Answering(Sub()
                       f.Show()
                       Dim until = Date.Now.AddSeconds(60)
@@ -198,6 +199,17 @@ Public Class RsGestatusTests
         End Using
         Assert.Equal(59.5D, CDec(Sql("SELECT SUM(tanxa_2) FROM qseli WHERE key_zd=1")))
         Assert.Equal(70.5D, CDec(Sql("SELECT SUM(tanxa_2) FROM qseli WHERE key_zd=2")))
+    End Sub
+
+    <Fact>
+    Public Sub Match_102_per_seller_links_nothing_when_the_days_waybills_and_return_differ()
+        RsWaybill(100D)
+        RsWaybill(10D, type:=5)
+        Waybill(1, 3, 0, "", 100D)
+        Using f = Run(-102, "buyer1", allowed:=1, perSeller:=True)
+            Assert.Equal("თანხა არ ემთხვევა. სხვაობა - -10", Shen(f, 0))
+        End Using
+        Assert.Equal(0, CInt(Sql("SELECT rsge FROM synotec WHERE key_zd=1")))
     End Sub
 
     <Fact>
