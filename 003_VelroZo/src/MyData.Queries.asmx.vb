@@ -137,7 +137,7 @@ Partial Public Class MyData
                                     Dim db1 As Double = dR(col_name(k))
                                     xreL.Elements(col_name(k)).Value = db1.ToString("G", culture1)
                                 Else
-                                    xreL.Elements(col_name(k)).Value = dR(col_name(k))
+                                    xreL.Elements(col_name(k)).Value = dR(col_name(k)).ToString
                                 End If
                             Next
                             xreL.Elements("Status").Value = 1

@@ -88,7 +88,7 @@ Partial Public Class MyData
                                 ElseIf TypeOf (Row(col_names(k))) Is Double Then
                                     ObjRow.Elements(col_names(k)).Value = CDbl(Row(col_names(k))).ToString("G", culture1)
                                 Else
-                                    ObjRow.Elements(col_names(k)).Value = Row(col_names(k))
+                                    ObjRow.Elements(col_names(k)).Value = Row(col_names(k)).ToString
                                 End If
 
                             Next

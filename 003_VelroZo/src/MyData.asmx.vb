@@ -51,6 +51,12 @@ Partial Public Class MyData
         Dim rt As XElement
         rt = rtNode
 
+        Dim dir_r() As String = get_dir(su, sp).Split("|")
+        If CInt(dir_r(0)) < 0 Then
+            rt.Elements("Status").Value = dir_r(0)
+            rt.Elements("Err_msg").Value = dir_r(1)
+            Return XElement_to_xmlNode1(rt)
+        End If
 
         Dim myHost As String = ConfigurationManager.AppSettings("MySqlHost")
         Dim myPort As Integer = CInt(ConfigurationManager.AppSettings("MySqlPort"))
@@ -99,7 +105,7 @@ Partial Public Class MyData
                                 Dim dblvd As Double = row(colIndex(i))
                                 myObject.Elements(colIndex(i)).Value = dblvd.ToString("G", culture1)
                             Else
-                                myObject.Elements(colIndex(i)).Value = CType(row(colIndex(i)), String)
+                                myObject.Elements(colIndex(i)).Value = row(colIndex(i)).ToString
                             End If
                         Next
                         myObject.Elements("Status").Value = CType(1, String)

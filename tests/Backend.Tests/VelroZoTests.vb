@@ -190,6 +190,8 @@ Public Class VelroZoTests
     Public Sub Get_SQL_returns_rows_formatted()
         Dim o = Soap("Get_SQL", "su", "anna", "sp", "secret", "Sql_txt", "SELECT key_p,name,prise2,akt FROM produqti").<Objects>.<Object>.Single()
         Assert.Equal({"1", "1", "Bread", "1.5000", "True"}, o.Elements().Select(Function(x) x.Value).ToArray())
+        o = Soap("Get_SQL", "su", "anna", "sp", "secret", "Sql_txt", "SELECT a.key_m,b.name FROM momcod a LEFT JOIN region b ON a.key_rg=b.key_rg WHERE a.key_m=3").<Objects>.<Object>.Single()
+        Assert.Equal({"1", "3", ""}, o.Elements().Select(Function(x) x.Value).ToArray())
     End Sub
 
     <Fact>
@@ -204,6 +206,8 @@ Public Class VelroZoTests
     Public Sub Get_SQL_dl_returns_rows()
         Dim r = Soap("Get_SQL_dl", "su", "anna", "sp", "secret", "Sql_txt", "SELECT name FROM momcod WHERE key_m<3 ORDER BY key_m")
         Assert.Equal({"Store", "Client A"}, r.<Objects>.<Object>.<name>.Select(Function(x) x.Value).ToArray())
+        r = Soap("Get_SQL_dl", "su", "anna", "sp", "secret", "Sql_txt", "SELECT b.name FROM momcod a LEFT JOIN region b ON a.key_rg=b.key_rg WHERE a.key_m=3")
+        Assert.Equal("1", r.<Objects>.<Object>.<Status>.Single().Value)
     End Sub
 
     <Fact>
@@ -214,8 +218,10 @@ Public Class VelroZoTests
 
     <Fact>
     Public Sub Get_My_SQL_reads_MySQL()
-        Dim o = Soap("Get_My_SQL", "su", "anna", "sp", "secret", "Sql_txt", "SELECT 'abc' s, 1.5 n, DATABASE() db").<Objects>.<Object>.Single()
-        Assert.Equal({"1", "abc", "1.5", "db_magazin"}, o.Elements().Select(Function(x) x.Value).ToArray())
+        Dim o = Soap("Get_My_SQL", "su", "anna", "sp", "secret", "Sql_txt", "SELECT 'abc' s, 1.5 n, DATABASE() db, NULL z").<Objects>.<Object>.Single()
+        Assert.Equal({"1", "abc", "1.5", "db_magazin", ""}, o.Elements().Select(Function(x) x.Value).ToArray())
+        Dim r = Soap("Get_My_SQL", "su", "anna", "sp", "wrong", "Sql_txt", "SELECT 'abc' s")
+        Assert.Equal({"-4", "0"}, {r.<Status>.Value, r.<Objects>.<Object>.Count().ToString()})
     End Sub
 
     <Fact>
