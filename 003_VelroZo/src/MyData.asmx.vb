@@ -398,7 +398,7 @@ Partial Public Class MyData
                 Dim sql_t() As String = Sql_txt.Split(";")
                 For Each sql_it As String In sql_t
                     daD = New OleDbDataAdapter(sql_it, vfp_con)
-                    daD.Fill(ds1)
+                    daD.Fill(ds1, IIf(ds1.Tables.Count = 0, "Table", "Table" & ds1.Tables.Count))
                 Next
                 Return ds1
             Catch ex As Exception

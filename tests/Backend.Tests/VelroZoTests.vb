@@ -214,6 +214,8 @@ Public Class VelroZoTests
     Public Sub Get_loc_DS_returns_a_DataSet()
         Dim r = Soap("Get_loc_DS", "su", "anna", "sp", "", "Sql_txt", "SELECT nomeri FROM manq")
         Assert.Equal("AA-001-AA", r.Descendants("nomeri").Single().Value)
+        r = Soap("Get_loc_DS", "su", "anna", "sp", "", "Sql_txt", "SELECT nomeri FROM manq;SELECT name FROM region")
+        Assert.Equal({"AA-001-AA", "Tbilisi"}, {r.Descendants("Table").Single().Value, r.Descendants("Table1").Single().Value})
     End Sub
 
     <Fact>
