@@ -146,8 +146,8 @@ Partial Public Class MyData
 
                         ' {7} writes the raw VAT_TYPE number into dbg_tp and {8} writes its
                         ' derived logical into dgg. The ? order is bar_kod, name, prise2, key_pj,
-                        ' ert, key_p, matching the parameter list below.
-                        sql_txt = String.Format("UPDATE produqti SET bar_kod=?,name=?,prise2=?,key_pj=?,ert_kd={5},ert=?,dbg_tp={7},dgg={8},akt={9} WHERE key_p=?", _
+                        ' ert, prise1, key_p, matching the parameter list below.
+                        sql_txt = String.Format("UPDATE produqti SET bar_kod=?,name=?,prise2=?,key_pj=?,ert_kd={5},ert=?,dbg_tp={7},dgg={8},akt={9},prise1=? WHERE key_p=?", _
                              Key_pn, goods("BAR_CODE").InnerText.Trim, goods("W_NAME").InnerText.Trim, _
                              Price2n, Key_pjn, Unit_idn, Unit_idx, Vat_type, IIf(Vat_type = 0, ".t.", ".f."), IIf(Enb1n = 1, ".t.", ".f."))
 
@@ -158,6 +158,7 @@ Partial Public Class MyData
                         dcD.Parameters.AddWithValue("prise2", Price2n)
                         dcD.Parameters.AddWithValue("key_pj", Key_pjn)
                         dcD.Parameters.AddWithValue("ert", Unit_idx)
+                        dcD.Parameters.AddWithValue("prise1", Price1n)
                         dcD.Parameters.AddWithValue("key_p", Key_pn)
                         dcD.ExecuteNonQuery()
                         ' The returned ID is the Key_p text exactly as the request sent it.

@@ -262,8 +262,8 @@ Public Class VelroZoTests
         Assert.Equal({"1", "2"}, {r.<Status>.Value, r.<ID>.Value})
         Assert.Single(Rows("SELECT * FROM prod_old WHERE key_p=2"))
         Assert.Equal("1", Soap("set_Goods", "su", "anna", "sp", "secret", "goods", Goods(2, "Milk 1L", "2.6", "3.9")).<Status>.Value)
-        Dim p = Rows("SELECT name,prise2,ert FROM produqti WHERE key_p=2")(0)
-        Assert.Equal({"Milk 1L", "3.9000", "box"}, {CStr(p("name")).Trim(), CDec(p("prise2")).ToString(CultureInfo.InvariantCulture), CStr(p("ert")).Trim()})
+        Dim p = Rows("SELECT name,prise2,ert,prise1 FROM produqti WHERE key_p=2")(0)
+        Assert.Equal({"Milk 1L", "3.9000", "box", "2.6000"}, {CStr(p("name")).Trim(), CDec(p("prise2")).ToString(CultureInfo.InvariantCulture), CStr(p("ert")).Trim(), CDec(p("prise1")).ToString(CultureInfo.InvariantCulture)})
         Assert.Equal({"Milk", "Milk", "Milk 1L"}, Rows("SELECT name FROM prod_old ORDER BY prise2").Select(Function(x) CStr(x("name")).Trim()).ToArray())
     End Sub
 
