@@ -152,10 +152,10 @@ Partial Public Class MyData
                                 ' Splits a partial shortage. With price 10, 3 remaining and 5
                                 ' needed, it writes -3 at 10 (cost 30) and then -2 at price 0.
                                 If raodx11 < raodx1 And raodx11 > 0 Then
-                                    dcD = New OleDbCommand(String.Format("INSERT INTO sacx_br (key_chq,key_sq,date,key_p,prise1,raod,arq) VALUES ({0},{1},{2},{3},{4},{5},0)", key_chq0, sq, f_Date(Dt1, True), key_nd, prisex1, -raodx11), vfp_con, dbTran) : dcD.ExecuteNonQuery()
+                                    dcD = New OleDbCommand(String.Format(Globalization.CultureInfo.InvariantCulture, "INSERT INTO sacx_br (key_chq,key_sq,date,key_p,prise1,raod,arq) VALUES ({0},{1},{2},{3},{4},{5},0)", key_chq0, sq, f_Date(Dt1, True), key_nd, prisex1, -raodx11), vfp_con, dbTran) : dcD.ExecuteNonQuery()
                                     prisex += prisex1 * raodx11 : raodx1 -= raodx11 : prisex1 = 0
                                 End If
-                                dcD = New OleDbCommand(String.Format("INSERT INTO sacx_br (key_chq,key_sq,date,key_p,prise1,raod,arq) VALUES ({0},{1},{2},{3},{4},{5},0)", key_chq0, sq, f_Date(Dt1, True), key_nd, prisex1, -raodx1), vfp_con, dbTran) : dcD.ExecuteNonQuery()
+                                dcD = New OleDbCommand(String.Format(Globalization.CultureInfo.InvariantCulture, "INSERT INTO sacx_br (key_chq,key_sq,date,key_p,prise1,raod,arq) VALUES ({0},{1},{2},{3},{4},{5},0)", key_chq0, sq, f_Date(Dt1, True), key_nd, prisex1, -raodx1), vfp_con, dbTran) : dcD.ExecuteNonQuery()
                                 prisex += prisex1 * raodx1
                             Next
                             ' Turns the total cost into a unit cost, e.g. 30 over 2 sold gives 15.
@@ -163,7 +163,7 @@ Partial Public Class MyData
 
                             ' prise1 is the computed unit cost, while prise2 and tanxa_2 come from
                             ' the input as sent.
-                            sql_txt = String.Format("INSERT INTO qseli (key_chq,key_zd,key_p,prise1,prise2,raod,tanxa_2,time,key_srv) VALUES ({0},{1},{2},{3},{4},{5},{6},{7},-1)", key_chq0, key_zd _
+                            sql_txt = String.Format(Globalization.CultureInfo.InvariantCulture, "INSERT INTO qseli (key_chq,key_zd,key_p,prise1,prise2,raod,tanxa_2,time,key_srv) VALUES ({0},{1},{2},{3},{4},{5},{6},{7},-1)", key_chq0, key_zd _
                                                                                            , Num_txt(obj_obr_goods("Key_p").InnerText) _
                                                                                            , prisex _
                                                                                            , Num_txt(obj_obr_goods("Price2").InnerText) _

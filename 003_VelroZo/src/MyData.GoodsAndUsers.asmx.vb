@@ -110,7 +110,7 @@ Partial Public Class MyData
                         ' Values in {n} slots are formatted into the text, while ? marks are bound
                         ' below. OLE DB binds parameters by position, so the AddWithValue calls
                         ' must follow the order of the ? marks, and their names are ignored.
-                        sql_txt = String.Format("INSERT INTO prod_old (key_p,bar_code,name,prise2,key_pj,ert_kd,ert,dgg,akt,prise1) VALUES (?,?,?,{3},{4},{5},?,{7},{8},{9})", _
+                        sql_txt = String.Format(System.Globalization.CultureInfo.InvariantCulture, "INSERT INTO prod_old (key_p,bar_code,name,prise2,key_pj,ert_kd,ert,dgg,akt,prise1) VALUES (?,?,?,{3},{4},{5},?,{7},{8},{9})", _
                                 Key_pn, Trim(CStr(Mytbl2(0).Item("bar_kod"))), Trim(CStr(Mytbl2(0).Item("name"))), Mytbl2(0).Item("prise2"), Mytbl2(0).Item("Key_pj"), _
                                 Mytbl2(0).Item("ert_kd"), Unit_id1, vat_t1, pr_a1, Mytbl2(0).Item("prise1"))
 
@@ -389,7 +389,7 @@ Partial Public Class MyData
                     Dim sta_i1 As Integer = 1
 
                     If fs_tpp1 = False Then
-                        dcD = New OleDbCommand(String.Format("UPDATE produqti SET prise2={1} WHERE key_p={0}", key_p, price), vfp_con)
+                        dcD = New OleDbCommand(String.Format(System.Globalization.CultureInfo.InvariantCulture, "UPDATE produqti SET prise2={1} WHERE key_p={0}", key_p, price), vfp_con)
                     Else
 
                         ' This lookup decides between update and insert. ExecuteScalar returns the
@@ -400,11 +400,11 @@ Partial Public Class MyData
                         ' 0, so the code goes to the insert branch.
                         If ob_key = key_p Then
                             sta_i1 = 2
-                            dcD = New OleDbCommand(String.Format("UPDATE prise_sab SET prise2={2} WHERE key_m={0} AND key_p={1}", key_m, key_p, price), vfp_con)
+                            dcD = New OleDbCommand(String.Format(System.Globalization.CultureInfo.InvariantCulture, "UPDATE prise_sab SET prise2={2} WHERE key_m={0} AND key_p={1}", key_m, key_p, price), vfp_con)
                         Else
                             ' A new store row starts with k_prise equal to prise2. Later updates
                             ' change only prise2.
-                            dcD = New OleDbCommand(String.Format("INSERT INTO prise_sab (key_m,key_p,prise2,k_prise) VALUES ({0},{1},{2},{2})", key_m, key_p, price), vfp_con)
+                            dcD = New OleDbCommand(String.Format(System.Globalization.CultureInfo.InvariantCulture, "INSERT INTO prise_sab (key_m,key_p,prise2,k_prise) VALUES ({0},{1},{2},{2})", key_m, key_p, price), vfp_con)
                         End If
                     End If
 
