@@ -83,8 +83,10 @@ Partial Public Class MyData
                 dcD = New OleDbCommand("SET DELETED ON", vfp_con)
                 dcD.ExecuteNonQuery()
                 sql_txt = String.Format("SELECT z.*,g.name name_gm,m.name name_mk,m.key_kl,nvl(mn.nomeri,'') nomeri,m.misam FROM (SELECT x.*,y.key_mn,y.rsge,y.stat_rs,y.synotec_nom,y.date FROM (SELECT key_zd,key_gm,key_mk,SUM(tanxa_2) tanxa_2,SUM(tanxa) tanxa FROM (SELECT a.key_zd,a.key_gm,a.key_mk,b.tanxa_2*a.nsh1 tanxa_2,b.tanxa*a.nsh1 tanxa FROM (SELECT key_zd,key_gm,key_mk,01 nsh1 FROM synotec WHERE stat_rs>=0 AND INLIST(oper%10,1) {0} UNION ALL SELECT key_zd,key_mk key_gm,key_gm key_mk,01 nsh1 FROM synotec WHERE stat_rs>=0 AND INLIST(oper%10,4) {0}) a INNER JOIN qseli b ON a.key_zd=b.key_zd WHERE b.raod<>0) c GROUP BY key_zd,key_gm,key_mk ORDER BY key_zd,key_gm,key_mk) x INNER JOIN synotec y ON x.key_zd=y.key_zd) z INNER JOIN momcod g ON z.key_gm=g.key_m INNER JOIN (SELECT a.key_m,a.key_kl,a.name,PADR(IIF(NVL(b.key_rg,0)>0,ALLTRIM(b.name)+'. ','')+ALLT(a.misam),250,' ') misam FROM momcod a LEFT JOIN region b ON a.key_rg=b.key_rg) m ON z.key_mk=m.key_m LEFT JOIN manq mn ON z.key_mn=mn.key_mn", sql_add_where)
+                If Trim(buyer_tin).Length > 0 Then sql_txt &= " WHERE ALLT(m.key_kl)==?"
                 dt_t1 = New DataTable()
                 daD = New OleDbDataAdapter(sql_txt, vfp_con)
+                If Trim(buyer_tin).Length > 0 Then daD.SelectCommand.Parameters.AddWithValue("tin", Trim(buyer_tin))
                 daD.Fill(dt_t1)
                 Dim now_date As Date
                 Dim full_amount As Decimal = 0
@@ -165,10 +167,13 @@ Partial Public Class MyData
         Dim sql0_p1 As String = ""
         Dim sql0_p2 As String = ""
         Dim sql0_p3 As String = ""
+        Dim st_vals() As String
         If zd_stat.Contains("<") Or zd_stat.Contains("=") Or zd_stat.Contains(">") Then
-            sql0_p3 = String.Format(" stat_rs{0} AND ", zd_stat)
+            st_vals = {zd_stat.TrimStart("<=> ".ToCharArray)}
+            sql0_p3 = String.Format(" stat_rs{0}? AND ", zd_stat.Substring(0, zd_stat.Length - st_vals(0).Length))
         Else
-            sql0_p3 = String.Format(" INLIST(stat_rs%10,{0}) AND ", zd_stat)
+            st_vals = zd_stat.Split(",")
+            sql0_p3 = String.Format(" INLIST(stat_rs%10,{0}) AND ", String.Join(",", st_vals.Select(Function(x) "?")))
         End If
         If key_rl > 0 Then
             sql0_p1 = String.Format(" key_gm={0} AND ", CType(key_rl, String))
@@ -232,8 +237,13 @@ Partial Public Class MyData
                 dcD = New OleDbCommand("SET DELETED ON", vfp_con)
                 dcD.ExecuteNonQuery()
                 sql_txt = String.Format("SELECT z.*,g.name name_gm,m.name name_mk,m.key_kl,NVL(mn.nomeri,'') nomeri,m.misam FROM (SELECT x.*,y.key_mn,y.rsge,y.stat_rs,y.synotec_nom,y.date FROM (SELECT MIN(key_zd) key_zd,rsge,date,key_gm,key_mk,SUM(tanxa_2) tanxa_2,SUM(tanxa) tanxa FROM (SELECT a.key_zd,a.date,a.rsge,a.key_gm,a.key_mk,(b.tanxa_2-b.fasd*b.raod)*a.nsh1 tanxa_2,b.tanxa*a.nsh1 tanxa FROM (SELECT key_zd,date,rsge,key_gm,key_mk,01 nsh1 FROM synotec WHERE {1}{2} INLIST(oper%10,1) {0} UNION ALL SELECT key_zd,date,rsge,key_mk key_gm,key_gm key_mk,01 nsh1 FROM synotec WHERE {1}{3} INLIST(oper%10,4) {0}) a INNER JOIN qseli b ON a.key_zd=b.key_zd {4}) c GROUP BY rsge,date,key_gm,key_mk ORDER BY rsge,date,key_gm,key_mk) x INNER JOIN synotec y ON x.key_zd=y.key_zd) z INNER JOIN momcod g ON z.key_gm=g.key_m INNER JOIN (SELECT a.key_m,a.key_kl,a.name,PADR(IIF(NVL(b.key_rg,0)>0,ALLTRIM(b.name)+'. ','')+ALLT(a.misam),250,' ') misam FROM momcod a LEFT JOIN region b ON a.key_rg=b.key_rg) m ON z.key_mk=m.key_m LEFT JOIN manq mn ON z.key_mn=mn.key_mn", sql_add_where, sql0_p3, sql0_p1, sql0_p2, dm_pir)
+                If Trim(buyer_tin).Length > 0 Then sql_txt &= " WHERE ALLT(m.key_kl)==?"
                 dt_t1 = New DataTable()
                 daD = New OleDbDataAdapter(sql_txt, vfp_con)
+                For Each st_v In st_vals.Concat(st_vals)
+                    daD.SelectCommand.Parameters.AddWithValue("st", CDec(st_v))
+                Next
+                If Trim(buyer_tin).Length > 0 Then daD.SelectCommand.Parameters.AddWithValue("tin", Trim(buyer_tin))
                 daD.Fill(dt_t1)
 
                 Dim now_date As Date

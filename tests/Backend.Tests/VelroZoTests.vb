@@ -342,6 +342,7 @@ Public Class VelroZoTests
     Public Sub get_waybills_lists_the_days_waybills()
         Dim w = Soap("get_waybills", "su", "anna", "sp", "secret", "buyer_tin", "", "begin_date_s", Date.Today.ToString("yyyy-MM-dd") & "T00:00:00").<WAYBILL>.Single()
         Assert.Equal("-4", Soap("get_waybills", "su", "anna", "sp", "wrong", "buyer_tin", "").<STATUS>.Value)
+        Assert.Empty(Soap("get_waybills", "su", "anna", "sp", "secret", "buyer_tin", "400").<WAYBILL>)
         Assert.Equal({"10", "Tbilisi. Rustaveli 5", "Store", "200123", "6", "2", "AA-001-AA", "ZD-10"},
                      {w.<ID>.Value, w.<END_ADDRESS>.Value, w.<SELLER_NAME>.Value, w.<BUYER_TIN>.Value, w.<FULL_AMOUNT>.Value, w.<PAY>.Value, w.<CAR_NUMBER>.Value, w.<WAYBILL_NUMBER>.Value})
     End Sub
@@ -352,6 +353,8 @@ Public Class VelroZoTests
         Assert.Equal({"10", "10"}, {r.<WAYBILL>.Single().<ID>.Value, r.<STATUS>.Value})
         Assert.Equal("-4", Soap("get_waybills2", "su", "anna", "sp", "wrong", "key_rl", 1, "zd_stat", "0", "dm_pir", "", "buyer_tin", "").<STATUS>.Value)
         Assert.Empty(Soap("get_waybills2", "su", "anna", "sp", "secret", "key_rl", 4, "zd_stat", "0", "dm_pir", "", "buyer_tin", "").<WAYBILL>)
+        Assert.Empty(Soap("get_waybills2", "su", "anna", "sp", "secret", "key_rl", 1, "zd_stat", "0", "dm_pir", "", "buyer_tin", "400").<WAYBILL>)
+        Assert.Equal("10", Soap("get_waybills2", "su", "anna", "sp", "secret", "key_rl", 1, "zd_stat", ">=0", "dm_pir", "", "buyer_tin", "200123").<WAYBILL>.Single().<ID>.Value)
     End Sub
 
     <Fact>
