@@ -335,9 +335,11 @@ Partial Public Class MyData
                 End If
 
                 For Each xmlElem As XmlNode In data_in.ChildNodes
-                    sql_txt = String.Format(sql_part & "({0},{1},{2},{3},'{4}',{5},{6},{7},DATETIME(),1)", next_key_zd, xmlElem.Item("key_dg").InnerText, xmlElem.Item("date").InnerText, _
+                    sql_txt = String.Format(sql_part & "({0},?,{2},{3},'{4}',{5},?,{7},DATETIME(),1)", next_key_zd, xmlElem.Item("key_dg").InnerText, xmlElem.Item("date").InnerText, _
                             oper1, conv_geo_times_b("გადახდა"), key_rl, xmlElem.Item("key_m").InnerText, key_sl)
                     dcD = New OleDbCommand(sql_txt, vfp_con, trD)
+                    dcD.Parameters.AddWithValue("key_dg", CInt(xmlElem.Item("key_dg").InnerText))
+                    dcD.Parameters.AddWithValue("key_m", CInt(xmlElem.Item("key_m").InnerText))
                     dcD.ExecuteNonQuery()
 
                     sql_txt = String.Format("INSERT INTO qseli (key_chq,key_zd,tanxa,time) VALUES ({0},{1},{2},DATETIME())", next_key_chq, next_key_zd, Decimal.Parse(xmlElem.Item("tanxa").InnerText, InvariantCulture).ToString(InvariantCulture))
